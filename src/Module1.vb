@@ -250,7 +250,7 @@ Module Module1
 
         MsgString = "是否对当前光标选定的行进行删除？"
         If MsgBox(MsgString, vbYesNo + vbQuestion, "删除行") = vbYes Then
-            If Appexcel.cell(第1行, 第2行).value <> "" Then
+            If Appexcel.Cells(1, 2).value <> "" Then
                 Appexcel.Application.ScreenUpdating = False
                 Appexcel.ActiveSheet.Unprotect(MyPassword)
                 ' Whole rows are removed for every row the selection spans, not only the active

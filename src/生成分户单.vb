@@ -102,7 +102,7 @@ Public Class 生成分户单
     ''' </summary>
     Public Sub 生成资产word估价分户单1()
         Appexcel.Application.StatusBar = "分户报告正在生成中......"
-        Dim i%, j%, address$, resultNum%, rowNum%
+        Dim i%, j%, p%, address$, resultNum%, rowNum%
         rowNum = Appexcel.Sheets("评估结果汇总表").Cells(Appexcel.Rows.Count, 1).End(-4162).Row
 
         ' If Word is already running, that instance is reused; otherwise a new one is started.
@@ -253,7 +253,7 @@ Public Class 生成分户单
     ''' </summary>
     Public Sub 生成房产word估价分户单1()
 
-        Dim i%, j%, address$, resultNum%, rowNum%
+        Dim i%, j%, p%, address$, resultNum%, rowNum%
 
 
 
