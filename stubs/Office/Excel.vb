@@ -192,7 +192,7 @@ Namespace Microsoft.Office.Interop.Excel
         Public ReadOnly Property ActiveSheet As Worksheet
             Get
                 Dim active = Book.Worksheets.FirstOrDefault(Function(s) s.TabActive)
-                Return New Worksheet(Me, If(active, Book.Worksheets.First(Function(s) s.Visibility = XLWorksheetVisibility.Visible)))
+                Return New Worksheet(Me, If(active, Book.Worksheets.OrderBy(Function(s) s.Position).First(Function(s) s.Visibility = XLWorksheetVisibility.Visible)))
             End Get
         End Property
 
@@ -238,7 +238,7 @@ Namespace Microsoft.Office.Interop.Excel
         End Property
 
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return book.Book.Worksheets.Select(Function(s) New Worksheet(book, s)).GetEnumerator()
+            Return book.Book.Worksheets.OrderBy(Function(s) s.Position).Select(Function(s) New Worksheet(book, s)).GetEnumerator()
         End Function
     End Class
 
