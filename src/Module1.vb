@@ -263,5 +263,32 @@ Module Module1
 
     End Sub
 
+    ' The 参数 sheet holds 评估机构 in B1 and a project's five parameters in column B from row
+    ' firstRow down (2 for an asset project, 8 for a building project), the fourth a date.
+    Public Sub Duqucanshu(ByVal JiGou As ComboBox, ByVal CanShu() As Control, ByVal firstRow As Integer)
+        Dim i As Integer, v
+        JiGou.Items.AddRange(New Object() {ZSB_NAME, ASB_NAME})
+        JiGou.Text = "" & Appexcel.Worksheets("参数").Range("b1").value
+        For i = 0 To 4
+            v = Appexcel.Worksheets("参数").Range("b" & firstRow + i).value
+            If TypeOf CanShu(i) Is DateTimePicker Then
+                If IsDate(v) Then CType(CanShu(i), DateTimePicker).Value = v
+            Else
+                CanShu(i).Text = "" & v
+            End If
+        Next
+    End Sub
+
+    Public Sub Xiehuicanshu(ByVal JiGou As ComboBox, ByVal CanShu() As Control, ByVal firstRow As Integer)
+        Dim i As Integer
+        Appexcel.Worksheets("参数").Range("b1").value = JiGou.Text
+        For i = 0 To 4
+            If TypeOf CanShu(i) Is DateTimePicker Then
+                Appexcel.Worksheets("参数").Range("b" & firstRow + i).value = CType(CanShu(i), DateTimePicker).Value.Date
+            Else
+                Appexcel.Worksheets("参数").Range("b" & firstRow + i).value = CanShu(i).Text
+            End If
+        Next
+    End Sub
 
 End Module

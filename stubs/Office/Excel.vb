@@ -360,15 +360,19 @@ Namespace Microsoft.Office.Interop.Excel
             Me.byRows = byRows
         End Sub
 
-        ' The first cell's value, evaluated; Nothing when it is empty. Setting it sets every cell, and
-        ' text beginning with = becomes a formula.
+        ' The first cell's value, evaluated; Nothing when it is empty, a Date where the cell shows a
+        ' date. Setting it sets every cell, and text beginning with = becomes a formula.
         Public Property Value As Object
             Get
-                Dim v = Area.FirstCell().Value
+                Dim c = Area.FirstCell()
+                Dim v = c.Value
+                Dim format = c.Style.NumberFormat
                 Select Case v.Type
                     Case XLDataType.Blank : Return Nothing
                     Case XLDataType.Boolean : Return v.GetBoolean()
-                    Case XLDataType.Number : Return v.GetNumber()
+                    Case XLDataType.Number
+                        If (format.NumberFormatId >= 14 AndAlso format.NumberFormatId <= 22) OrElse New ExcelNumberFormat.NumberFormat(format.Format).IsDateTimeFormat Then Return Date.FromOADate(v.GetNumber())
+                        Return v.GetNumber()
                     Case XLDataType.DateTime : Return v.GetDateTime()
                     Case Else : Return v.ToString()
                 End Select
