@@ -14,9 +14,9 @@ Public Class 生成分户单
             Else
                 Me.CheckedListBox1.Items.Add(Appexcel.ActiveWorkbook.Sheets("评估结果汇总表").Range("C" & i).value)
                 If Appexcel.Sheets("评估结果汇总表").Range("C" & i).value = Nothing Then
-                    Me.CheckedListBox1.SetItemChecked(i, False)
+                    Me.CheckedListBox1.SetItemChecked(Me.CheckedListBox1.Items.Count - 1, False)
                 Else
-                    Me.CheckedListBox1.SetItemChecked(i, True)
+                    Me.CheckedListBox1.SetItemChecked(Me.CheckedListBox1.Items.Count - 1, True)
                 End If
             End If
         Next i
@@ -381,7 +381,7 @@ Public Class 生成分户单
     ''' </summary>
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
         '先取消所有的选项
-        For Each index In Me.CheckedListBox1.CheckedIndices
+        For Each index In Me.CheckedListBox1.CheckedIndices.Cast(Of Integer)().ToList()
             Me.CheckedListBox1.SetItemCheckState(index, CheckState.Unchecked)
         Next
         Dim filter As String = Me.TextBox1.Text

@@ -381,6 +381,8 @@ Namespace Microsoft.Office.Interop.Excel
                 For Each c In Area.Cells()
                     If TypeOf value Is String AndAlso CStr(value).StartsWith("=") Then
                         c.FormulaA1 = CStr(value)
+                    ElseIf "".Equals(value) Then
+                        c.Clear(XLClearOptions.Contents)
                     Else
                         c.Value = XLCellValue.FromObject(value)
                     End If
