@@ -135,7 +135,7 @@ Public Class 导入与合并
                     ' The three spaces must match the cell text exactly.
                     Dim strFind As String = "合   计"
                     For Each ky As Object In ex
-                        If ky.value = strFind Then
+                        If CStr(ky.value) = strFind Then
                             Appexcel.Worksheets("评估结果汇总表").Range("d" & um + 1).FormulaR1C1 = "=" & sh_name & "!R" & ky.Row & "C7"
                         End If
                     Next
@@ -297,7 +297,7 @@ Public Class 导入与合并
                     Appexcel.ActiveSheet.Range("b5").value = Appexcel.Workbooks.Item(h_wbname).Sheets(sh_name).Range("b5").value
                     Appexcel.ActiveSheet.Range("b6").value = Appexcel.Workbooks.Item(h_wbname).Sheets(sh_name).Range("b6").value
                     Appexcel.ActiveSheet.Range("b7").value = Appexcel.Workbooks.Item(h_wbname).Sheets(sh_name).Range("b7").value
-                    Appexcel.ActiveSheet.Range("b11").value = Appexcel.Workbooks.Item(h_wbname).Sheets(sh_name).Range("b17").value
+                    Appexcel.ActiveSheet.Range("b11").value = Appexcel.Workbooks.Item(h_wbname).Sheets(sh_name).Range("b11").value
                     Appexcel.ActiveSheet.Range("f12").value = Appexcel.Workbooks.Item(h_wbname).Sheets(sh_name).Range("f12").value
                     Appexcel.Sheets("房产").Visible = False
                     Appexcel.Worksheets("房产").Protect("qwertyu123456789", DrawingObjects:=True, Contents:=True, _
