@@ -304,6 +304,8 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
 
+        Public ReadOnly Property Shapes As New Shapes(Me)
+
         Public ReadOnly Property ProtectContents As Boolean
             Get
                 Return Sheet.IsProtected
@@ -447,6 +449,23 @@ Namespace Microsoft.Office.Interop.Excel
             Return Owner.Cells(r, Column)
         End Function
 
+        ' Distances from the sheet's top left corner, in points.
+        Public ReadOnly Property Left As Single
+            Get
+                Return Enumerable.Range(1, Column - 1).Sum(Function(c) ColumnPoints(Owner.Sheet, c))
+            End Get
+        End Property
+
+        Public ReadOnly Property Top As Single
+            Get
+                Return Enumerable.Range(1, Row - 1).Sum(Function(r) CSng(Owner.Sheet.Row(r).Height))
+            End Get
+        End Property
+
+        Friend Shared Function ColumnPoints(ByVal sheet As IXLWorksheet, ByVal column As Integer) As Single
+            Return CSng(sheet.Column(column).Width * 5.25 + 3.75)
+        End Function
+
         Public ReadOnly Property EntireRow As Range
             Get
                 Return New Range(Owner, Owner.Sheet.Range(Row, 1, Row + Area.RowCount() - 1, XLHelper.MaxColumnNumber), True)
@@ -479,6 +498,29 @@ Namespace Microsoft.Office.Interop.Excel
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return Area.Cells().Select(Function(c) New Range(Owner, c.AsRange())).GetEnumerator()
         End Function
+    End Class
+
+    Public Class Shapes
+        Private ReadOnly sheet As Worksheet
+
+        Friend Sub New(ByVal sheet As Worksheet)
+            Me.sheet = sheet
+        End Sub
+
+        ' The picture goes into the workbook, at the cell that holds the point Left, Top.
+        Public Sub AddPicture(ByVal Filename As String, ByVal LinkToFile As Object, ByVal SaveWithDocument As Object,
+                              ByVal Left As Single, ByVal Top As Single, ByVal Width As Single, ByVal Height As Single)
+            Dim column = 1, row = 1
+            Do While Left >= Range.ColumnPoints(sheet.Sheet, column)
+                Left -= Range.ColumnPoints(sheet.Sheet, column)
+                column += 1
+            Loop
+            Do While Top >= sheet.Sheet.Row(row).Height
+                Top -= CSng(sheet.Sheet.Row(row).Height)
+                row += 1
+            Loop
+            sheet.Sheet.AddPicture(Filename).MoveTo(sheet.Sheet.Cell(row, column)).WithSize(CInt(Width * 4 / 3), CInt(Height * 4 / 3))
+        End Sub
     End Class
 
     Public Class Font

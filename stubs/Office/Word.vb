@@ -5,6 +5,8 @@ Imports System.Runtime.InteropServices
 Imports DocumentFormat.OpenXml
 Imports DocumentFormat.OpenXml.Packaging
 Imports W = DocumentFormat.OpenXml.Wordprocessing
+Imports DW = DocumentFormat.OpenXml.Drawing.Wordprocessing
+Imports Pic = DocumentFormat.OpenXml.Drawing.Pictures
 
 Namespace Microsoft.Office.Interop.Word
     <ProgId("Word.Application")>
@@ -139,12 +141,12 @@ Namespace Microsoft.Office.Interop.Word
 
     ' Where typing goes: after a bookmark's start, or at the start of a paragraph.
     Public Class Selection
-        Private ReadOnly app As Application
+        Friend ReadOnly App As Application
         Private at As OpenXmlElement
         Private atStart As Boolean
 
         Friend Sub New(ByVal app As Application)
-            Me.app = app
+            Me.App = app
         End Sub
 
         Friend Sub Place(ByVal element As OpenXmlElement, ByVal start As Boolean)
@@ -156,7 +158,7 @@ Namespace Microsoft.Office.Interop.Word
 
         ' What is -1, Word's wdGoToBookmark.
         Public Sub [GoTo](Optional ByVal What As Object = Nothing, Optional ByVal Which As Object = Nothing, Optional ByVal Count As Object = Nothing, Optional ByVal Name As Object = Nothing)
-            Place(app.ActiveDocument.Body.Descendants(Of W.BookmarkStart)().First(Function(b) b.Name.Value = CStr(Name)), False)
+            Place(App.ActiveDocument.Body.Descendants(Of W.BookmarkStart)().First(Function(b) b.Name.Value = CStr(Name)), False)
         End Sub
 
         Public Sub TypeText(ByVal Text As String)
@@ -185,5 +187,30 @@ Namespace Microsoft.Office.Interop.Word
         Friend Sub New(ByVal selection As Selection)
             Me.selection = selection
         End Sub
+
+        ' A PNG picture, at its own size, where the selection is.
+        Public Sub AddPicture(ByVal FileName As String)
+            Dim bytes = IO.File.ReadAllBytes(FileName)
+            Dim main = selection.App.ActiveDocument.Package.MainDocumentPart
+            Dim part = main.AddImagePart(ImagePartType.Png)
+            Using stream As New IO.MemoryStream(bytes)
+                part.FeedData(stream)
+            End Using
+            Dim size As New Drawing.Extents With {.Cx = Pixels(bytes, 16), .Cy = Pixels(bytes, 20)}
+            Dim picture As New Pic.Picture(
+                New Pic.NonVisualPictureProperties(New Pic.NonVisualDrawingProperties With {.Id = 0UI, .Name = IO.Path.GetFileName(FileName)}, New Pic.NonVisualPictureDrawingProperties()),
+                New Pic.BlipFill(New Drawing.Blip With {.Embed = main.GetIdOfPart(part)}, New Drawing.Stretch(New Drawing.FillRectangle())),
+                New Pic.ShapeProperties(New Drawing.Transform2D(New Drawing.Offset With {.X = 0, .Y = 0}, size.CloneNode(True)),
+                                        New Drawing.PresetGeometry With {.Preset = Drawing.ShapeTypeValues.Rectangle}))
+            Dim inline As New DW.Inline(New DW.Extent With {.Cx = size.Cx, .Cy = size.Cy},
+                New DW.DocProperties With {.Id = 1UI, .Name = "二维码"},
+                New Drawing.Graphic(New Drawing.GraphicData(picture) With {.Uri = "http://schemas.openxmlformats.org/drawingml/2006/picture"}))
+            selection.Insert(New W.Run(New W.Drawing(inline)))
+        End Sub
+
+        ' A PNG's width or height, read from its header, in EMUs (9525 a pixel).
+        Private Shared Function Pixels(ByVal png() As Byte, ByVal offset As Integer) As Long
+            Return ((CLng(png(offset)) << 24) Or (CLng(png(offset + 1)) << 16) Or (CLng(png(offset + 2)) << 8) Or png(offset + 3)) * 9525
+        End Function
     End Class
 End Namespace
