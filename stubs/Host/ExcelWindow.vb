@@ -89,9 +89,13 @@ Public Class ExcelWindow
             AddHandler b.Click, Sub() CType(item, RibbonButton).PerformClick()
         ElseIf TypeOf item Is RibbonMenu Then
             Dim menu As New ContextMenuStrip()
-            For Each entry In CType(item, RibbonMenu).Items.OfType(Of RibbonButton)().Where(Function(x) x.Visible)
-                Dim pressed = entry
-                menu.Items.Add(entry.Label, Nothing, Sub() pressed.PerformClick()).Enabled = entry.Enabled
+            For Each entry In CType(item, RibbonMenu).Items.Where(Function(x) x.Visible)
+                Dim pressed = TryCast(entry, RibbonButton)
+                If pressed Is Nothing Then
+                    menu.Items.Add(New ToolStripSeparator())
+                Else
+                    menu.Items.Add(entry.Label, Nothing, Sub() pressed.PerformClick()).Enabled = entry.Enabled
+                End If
             Next
             b.Text &= " ▾"
             AddHandler b.Click, Sub() menu.Show(b, 0, b.Height)

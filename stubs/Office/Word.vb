@@ -128,10 +128,7 @@ Namespace Microsoft.Office.Interop.Word
         End Sub
 
         ' Cell(r, c).Range = value replaces the cell's text.
-        Public Property Range As Object
-            Get
-                Return element.InnerText
-            End Get
+        Public WriteOnly Property Range As Object
             Set(ByVal value As Object)
                 element.RemoveAllChildren(Of W.Paragraph)()
                 element.Append(New W.Paragraph(New W.Run(New W.Text(CStr(value)))))
