@@ -54,7 +54,7 @@ Namespace Microsoft.Office.Interop.Excel
 
         Public ReadOnly Property Worksheets As Sheets
             Get
-                Return ActiveWorkbook.Sheets
+                Return Sheets
             End Get
         End Property
 
@@ -185,7 +185,7 @@ Namespace Microsoft.Office.Interop.Excel
 
         Public ReadOnly Property Worksheets As Sheets
             Get
-                Return New Sheets(Me)
+                Return Sheets
             End Get
         End Property
 
