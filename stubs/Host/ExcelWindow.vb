@@ -19,6 +19,7 @@ Public Class ExcelWindow
     Private ReadOnly status As New Label With {.Dock = DockStyle.Bottom, .Height = 22}
     Private ReadOnly refresher As New Timer With {.Interval = 500}
     Private showing As String = ""
+    Private rebuilding As Boolean
 
     <STAThread>
     Public Shared Sub Main()
@@ -74,7 +75,7 @@ Public Class ExcelWindow
         Controls.Add(bar)
         Controls.Add(status)
         AddHandler books.SelectionChangeCommitted, Sub() CType(app.Workbooks(books.SelectedIndex + 1), Workbook).Activate()
-        AddHandler sheets.Selecting, Sub(s, e) If e.TabPage IsNot Nothing Then CType(app.Sheets(e.TabPage.Text), Worksheet).Select()
+        AddHandler sheets.Selecting, Sub(s, e) If Not rebuilding AndAlso e.TabPage IsNot Nothing Then CType(app.Sheets(e.TabPage.Text), Worksheet).Select()
         AddHandler grid.SelectionChanged, AddressOf SelectCells
         AddHandler grid.CellEndEdit, AddressOf TypeValue
         AddHandler refresher.Tick, Sub() ShowBook()
@@ -119,12 +120,15 @@ Public Class ExcelWindow
         Dim visible = app.Sheets.Cast(Of Worksheet)().Where(Function(s) s.Visible).Select(Function(s) s.Name).ToList()
         Dim active = app.ActiveSheet
         Dim shown = app.ActiveWorkbook.Name & "|" & String.Join("|", visible)
+        ' The tab changes made here only follow Excel: they must not select a sheet.
+        rebuilding = True
         If shown <> showing Then
             showing = shown
             sheets.TabPages.Clear()
             visible.ForEach(Sub(n) sheets.TabPages.Add(n, n))
         End If
         If sheets.SelectedTab Is Nothing OrElse sheets.SelectedTab.Text <> active.Name Then sheets.SelectedIndex = visible.IndexOf(active.Name)
+        rebuilding = False
         status.Text = status_ & "    " & active.Name & If(active.ProtectContents, "：受保护", "：未保护")
         If grid.IsCurrentCellInEditMode Then Return
         For r = 1 To ShownRows
