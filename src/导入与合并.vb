@@ -121,10 +121,12 @@ Public Class 导入与合并
                     ' active workbook's summary sheet.
                     um = Appexcel.Sheets("评估结果汇总表").Cells(Appexcel.Rows.Count, 1).End(-4162).Row
                     po = Appexcel.Sheets("评估结果汇总表").Cells(um, 1).value
+                    ' Above row 8 is the header 序号: the summary has no household yet.
+                    If um < 8 Then po = 0
                     cou = Appexcel.Workbooks.Item(h_wbname).Sheets(sh_name).Cells(1, 2).value
                     Appexcel.Worksheets("评估结果汇总表").Unprotect("qwertyu123456789")
                     ' The number is the previous A value plus one, written as a constant formula.
-                    ' For example, 5 above gives "=6".
+                    ' For example, 5 above gives "=6", and an empty summary "=1".
                     Appexcel.Worksheets("评估结果汇总表").Range("a" & um + 1).FormulaR1C1 = "=" & po + 1
                     Appexcel.Worksheets("评估结果汇总表").Range("b" & um + 1).FormulaR1C1 = "=" & sh_name & "!R3C7"
                     Appexcel.Worksheets("评估结果汇总表").Range("c" & um + 1).FormulaR1C1 = Appexcel.ActiveSheet.Name

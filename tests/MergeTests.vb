@@ -16,8 +16,8 @@ Public Class MergeTests
         Answering(AddressOf form.Button1.PerformClick, answers)
     End Sub
 
-    ' A source project whose first household has seven item rows, then an active one with one.
-    Private Shared Function TwoProjects(ByVal asset As Boolean) As Object
+    ' A source project whose first household has seven item rows, then an active one with these.
+    Private Shared Function TwoProjects(ByVal asset As Boolean, ByVal ParamArray active() As String) As Object
         ProjectTests.NewProject(asset, "张三", "李四")
         Dim source = App.ActiveWorkbook
         App.Worksheets("张三").Select()
@@ -26,13 +26,13 @@ Public Class MergeTests
             App.ActiveSheet.Range("a" & r).Value = r
             App.ActiveSheet.Range(If(asset, "g", "f") & r).Value = 100
         Next
-        ProjectTests.NewProject(asset, "赵六")
+        ProjectTests.NewProject(asset, active)
         Return source
     End Function
 
     <Fact>
     Public Sub AssetHouseholdsAreRebuiltFromTheTemplateWithTheirItemRows()
-        Dim source = TwoProjects(True)
+        Dim source = TwoProjects(True, "赵六")
         source.Worksheets("张三").Range("c5").Value = "张三"
         Merge(False, False, "OK")
         Assert.Contains("所有项目成功的进行了合并", Messages.Single())
@@ -46,7 +46,7 @@ Public Class MergeTests
 
     <Fact>
     Public Sub BuildingHouseholdsAreRebuiltFromTheTemplate()
-        Dim source = TwoProjects(False)
+        Dim source = TwoProjects(False, "赵六")
         source.Worksheets("张三").Range("b11").Value = "征收补偿"
         Merge(True, False, "OK")
         Dim copy = App.Worksheets("张三")
@@ -61,13 +61,13 @@ Public Class MergeTests
         Merge(False, True, "OK")
         Assert.Equal("张三", App.Sheets(2).Name)
         Dim summary = App.Worksheets("评估结果汇总表")
-        Assert.Equal("=张三!R14C7", summary.Range("d9").FormulaR1C1)
-        Assert.Equal(700.0, summary.Range("d9").Value)
+        Assert.Equal("=张三!R14C7", summary.Range("d8").FormulaR1C1)
+        Assert.Equal({1.0, "张三", 700.0, 2.0, "李四"}, {"a8", "c8", "d8", "a9", "c9"}.Select(Function(c) summary.Range(c).Value))
     End Sub
 
     <Fact>
     Public Sub AThirdWorkbookTheWrongTypeOrNothingTickedMergeNothing()
-        TwoProjects(True)
+        TwoProjects(True, "赵六")
         Merge(True, False, "OK")
         Assert.Contains("不是房产征收分户表格", Messages.Last())
         Application.OpenForms.OfType(Of pelralia.导入与合并)().Single().Close()
