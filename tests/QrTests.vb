@@ -26,13 +26,13 @@ Public Class QrTests
     <Fact>
     Public Sub ExcelGetsTheCodeAtTheActiveCellAndKeepsItWhenSaved()
         ProjectTests.NewProject(True, "张三")
-        App.ActiveSheet.Range("d9").Select()
+        App.ActiveSheet.Range("f2").Select()
         OpenForm("张三 编号-张三").Button1.PerformClick()
         Dim path = IO.Path.Combine(IO.Path.GetTempPath(), "二维码测试.xlsx")
         App.ActiveWorkbook.SaveAs(path)
         Using book As New XLWorkbook(path)
             Dim picture = book.Worksheet("张三").Pictures.Single()
-            Assert.Equal("D9", picture.TopLeftCell.Address.ToStringRelative())
+            Assert.Equal("F2", picture.TopLeftCell.Address.ToStringRelative())
             Assert.Equal(Code("张三 编号-张三"), picture.ImageStream.ToArray())
         End Using
     End Sub
