@@ -66,8 +66,8 @@ Public Class ReportTests
         Answering(AddressOf form.Button1.PerformClick, "OK")
         Dim fields As Dictionary(Of String, String) = Nothing, rows As List(Of String()) = Nothing
         ReadReport("房产分户报告汇总", "王五", fields, rows)
-        Assert.Equal({"江城区政府", "江北一期", "---", "征收补偿", "王五", "2020年06月01日", "市场价值", "450,000.00元整", "无", "2020年07月01日"},
-                     {"征收人", "征收范围", "征收编号", "估价目的", "被征收人", "价值时点", "价值类型", "合计", "其他事项", "报告日期"}.Select(Function(k) fields(k)))
+        Assert.Equal({"编号-王五", "江城区政府", "江北一期", "---", "征收补偿", "王五", "2020年06月01日", "市场价值", "450,000.00元整", "无", "2020年07月01日"},
+                     {"分户报告编号", "征收人", "征收范围", "征收编号", "估价目的", "被征收人", "价值时点", "价值类型", "合计", "其他事项", "报告日期"}.Select(Function(k) fields(k)))
         Assert.Equal(7, rows.Count)
         Assert.Equal({"1", "江北路1号", "", "", "5,000.00", "450,000.00"}, rows(1))
     End Sub
