@@ -510,13 +510,12 @@ Namespace Microsoft.Office.Interop.Excel
         ' The picture goes into the workbook, at the cell that holds the point Left, Top.
         Public Sub AddPicture(ByVal Filename As String, ByVal LinkToFile As Object, ByVal SaveWithDocument As Object,
                               ByVal Left As Single, ByVal Top As Single, ByVal Width As Single, ByVal Height As Single)
-            ' Each cell's far edge is summed as Range.Left and Range.Top sum it, so a cell's own Left and
-            ' Top fall in that cell.
+            ' Each cell's far edge is the next cell's Left or Top, so a cell's own Left and Top fall in it.
             Dim column = 1, row = 1
-            Do While Left >= Enumerable.Range(1, column).Sum(Function(c) Range.ColumnPoints(sheet.Sheet, c))
+            Do While Left >= sheet.Cells(1, column + 1).Left
                 column += 1
             Loop
-            Do While Top >= Enumerable.Range(1, row).Sum(Function(r) CSng(sheet.Sheet.Row(r).Height))
+            Do While Top >= sheet.Cells(row + 1, 1).Top
                 row += 1
             Loop
             sheet.Sheet.AddPicture(Filename).MoveTo(sheet.Sheet.Cell(row, column)).WithSize(CInt(Width * 4 / 3), CInt(Height * 4 / 3))
