@@ -54,6 +54,8 @@ Module Module1
             Appexcel.Application.ScreenUpdating = False
 
             Appexcel.Sheets("资产").Visible = True
+            ' The template is protected after the first household, and a copy of it would be too.
+            Appexcel.Worksheets("资产").Unprotect(MyPassword)
             ' The copy is placed before the last sheet and becomes the active sheet, so
             ' ActiveSheet below refers to the new household sheet until it is protected.
             Appexcel.Sheets("资产").Copy(before:=Appexcel.Sheets(Appexcel.Sheets.Count))
@@ -61,6 +63,17 @@ Module Module1
             ' name that needs no quoting, which is why the prompt warns against operator
             ' characters.
             Appexcel.ActiveSheet.Name = XMMC
+            ' A name that Excel refuses (too long, a forbidden character, or another sheet's name in
+            ' any case) leaves the copy under its own name: it is removed and nothing is written.
+            If Appexcel.ActiveSheet.Name <> XMMC Then
+                Appexcel.DisplayAlerts = False
+                Appexcel.ActiveSheet.Delete()
+                Appexcel.DisplayAlerts = True
+                Appexcel.Sheets("资产").Visible = False
+                Appexcel.Application.ScreenUpdating = True
+                MsgBox("录入的被征收人名称不能作为工作表名称，请重新录入新的被征收人名称！", vbOKOnly + vbExclamation, "名称无效提示")
+                Exit Sub
+            End If
             Appexcel.Worksheets(XMMC).Range("c5") = XMMC
             Appexcel.Worksheets(XMMC).Range("g4") = "" & FHBGKH & ""
             Appexcel.Sheets("资产").Visible = False
@@ -143,6 +156,15 @@ Module Module1
             Appexcel.Sheets("房产").Copy(before:=Appexcel.Sheets(Appexcel.Sheets.Count))
 
             Appexcel.ActiveSheet.Name = XMMC
+            If Appexcel.ActiveSheet.Name <> XMMC Then
+                Appexcel.DisplayAlerts = False
+                Appexcel.ActiveSheet.Delete()
+                Appexcel.DisplayAlerts = True
+                Appexcel.Sheets("房产").Visible = False
+                Appexcel.Application.ScreenUpdating = True
+                MsgBox("录入的被征收人名称不能作为工作表名称，请重新录入新的被征收人名称！", vbOKOnly + vbExclamation, "名称无效提示")
+                Exit Sub
+            End If
             Appexcel.Worksheets(XMMC).Range("b12").value = XMMC
             Appexcel.Worksheets(XMMC).Range("a4").value = "分户报告编号：" & FHBGKH & ""
             Appexcel.Sheets("房产").Visible = False

@@ -67,18 +67,25 @@ Public Class ProjectTests
     End Sub
 
     <Fact>
-    Public Sub AddingAHouseholdRefusesADuplicateAnEmptyNameAndTheOtherProjectType()
+    Public Sub AddingAHouseholdRefusesTakenEmptyOrInvalidNamesAndTheOtherProjectType()
         NewProject(True, "张三")
         Click(Ribbon.Button4, "张三", "OK")
         Assert.StartsWith("名称重复提示", Messages.Last())
         Click(Ribbon.Button4, "", "编号")
+        Click(Ribbon.Button4, "参数", "编号", "OK")
+        Assert.StartsWith("名称无效提示", Messages.Last())
         Click(Ribbon.Button11, "OK")
         Assert.Contains("无法增加房产分户表功能", Messages.Last())
         Assert.Equal(6, App.Sheets.Count)
         Assert.Null(Summary().Range("a9").Value)
+        Assert.Null(App.Worksheets("参数").Range("c5").Value)
         NewProject(False)
         Click(Ribbon.Button4, "OK")
         Assert.Contains("无法增加资产分户表功能", Messages.Last())
+        Click(Ribbon.Button11, "Abc", "编号")
+        Click(Ribbon.Button11, "ABC", "编号", "OK")
+        Assert.StartsWith("名称无效提示", Messages.Last())
+        Assert.Equal({"Abc", Nothing}, {Summary().Range("c8").Value, Summary().Range("c9").Value})
     End Sub
 
     <Fact>

@@ -19,6 +19,8 @@ Namespace Microsoft.Office.Interop.Excel
         Public Property ActiveWorkbook As Workbook
         Public Property Visible As Boolean
         Public Property ScreenUpdating As Boolean = True
+        ' This stand-in asks nothing before it deletes a sheet.
+        Public Property DisplayAlerts As Boolean = True
 
         Public Sub New()
             Workbooks = New Workbooks(Me)
@@ -334,6 +336,11 @@ Namespace Microsoft.Office.Interop.Excel
             made.Position = target.Sheet.Position + If(Before Is Nothing, 1, 0)
             made.Visibility = XLWorksheetVisibility.Visible
             Call New Worksheet(target.Book, made).Select()
+        End Sub
+
+        ' The workbook's first visible sheet becomes the active one.
+        Public Sub Delete()
+            Sheet.Delete()
         End Sub
 
         ' Protecting a protected sheet again needs its password, as in Excel.
