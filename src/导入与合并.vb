@@ -76,8 +76,8 @@ Public Class 导入与合并
         Dim ij
         Dim ip
         Dim xml As Boolean = True
-        ' Errors are skipped statement by statement. A failed copy or rename still lets the
-        ' summary rows for that household be written.
+        ' Errors are skipped statement by statement. A household whose copy cannot take its name
+        ' is removed again below, before any summary row is written for it.
         On Error Resume Next   '如果遇到错误,忽略掉
         '激活工作薄的名赋值
         ij = Appexcel.ActiveWorkbook.Name
@@ -117,6 +117,15 @@ Public Class 导入与合并
                     ' later reads of ActiveSheet.Name get the copied sheet.
                     Appexcel.Workbooks.Item(h_wbname).Sheets(sh_name).Copy(Before:=Appexcel.ActiveWorkbook.Sheets("使用说明"))
                     Appexcel.ScreenUpdating = True
+                    ' A name that the active workbook already holds gives the copy Excel's own name,
+                    ' such as "张三 (2)": the copy is removed and the household is not merged.
+                    If Appexcel.ActiveSheet.Name <> sh_name Then
+                        Appexcel.DisplayAlerts = False
+                        Appexcel.ActiveSheet.Delete()
+                        Appexcel.DisplayAlerts = True
+                        MsgBox("当前项目表中已经存在名称为[" & sh_name & "]的工作表，该分户表没有合并！", MsgBoxStyle.Information, "提示")
+                        Continue For
+                    End If
                     ' The new summary row goes at um+1, under the last value in column A of the
                     ' active workbook's summary sheet.
                     um = Appexcel.Sheets("评估结果汇总表").Cells(Appexcel.Rows.Count, 1).End(-4162).Row
@@ -188,15 +197,25 @@ Public Class 导入与合并
                     Appexcel.Sheets("资产").Visible = False
                     Appexcel.Worksheets("资产").Protect("qwertyu123456789", DrawingObjects:=True, Contents:=True, _
                                      Scenarios:=True, AllowFormattingCells:=True)
+                    ' A copy that could not take the name is removed, as in the old-version path.
+                    If Appexcel.ActiveSheet.Name <> sh_name Then
+                        Appexcel.DisplayAlerts = False
+                        Appexcel.ActiveSheet.Delete()
+                        Appexcel.DisplayAlerts = True
+                        Appexcel.Application.ScreenUpdating = True
+                        Appexcel.Application.StatusBar = False
+                        MsgBox("当前项目表中已经存在名称为[" & sh_name & "]的工作表，该分户表没有合并！", MsgBoxStyle.Information, "提示")
+                        Continue For
+                    End If
                     '查找最后一行有值的行
                     um = Appexcel.Sheets("评估结果汇总表").Cells(Appexcel.Rows.Count, 1).End(-4162).Row
                     po = Appexcel.Workbooks.Item(ij).Sheets("评估结果汇总表").Cells(um, 1).value
+                    If um < 8 Then po = 0
                     cou = Appexcel.Workbooks.Item(h_wbname).Sheets(sh_name).Cells(1, 2).value
                     '把工作薄锁定状态取消
                     Appexcel.Workbooks.Item(ij).Worksheets("评估结果汇总表").Unprotect("qwertyu123456789")
-                    ' This path numbers by position in the list (i+1), not by the previous summary
-                    ' value, so unchecked items leave gaps in the numbering.
-                    Appexcel.Workbooks.Item(ij).Sheets("评估结果汇总表").Range("a" & um + 1).FormulaR1C1 = "=" & i + 1
+                    ' As in the old-version path, the number follows the previous summary row.
+                    Appexcel.Workbooks.Item(ij).Sheets("评估结果汇总表").Range("a" & um + 1).FormulaR1C1 = "=" & po + 1
 
                     ' Column B gets a value here, not a link as in the old-version path.
                     Appexcel.Worksheets("评估结果汇总表").Range("b" & um + 1).value = Appexcel.Workbooks.Item(h_wbname).Sheets(sh_name).Range("g4").value
@@ -304,13 +323,22 @@ Public Class 导入与合并
                     Appexcel.Sheets("房产").Visible = False
                     Appexcel.Worksheets("房产").Protect("qwertyu123456789", DrawingObjects:=True, Contents:=True, _
                                      Scenarios:=True, AllowFormattingCells:=True)
+                    If Appexcel.ActiveSheet.Name <> sh_name Then
+                        Appexcel.DisplayAlerts = False
+                        Appexcel.ActiveSheet.Delete()
+                        Appexcel.DisplayAlerts = True
+                        Appexcel.Application.ScreenUpdating = True
+                        MsgBox("当前项目表中已经存在名称为[" & sh_name & "]的工作表，该分户表没有合并！", MsgBoxStyle.Information, "提示")
+                        Continue For
+                    End If
                     '查找最后一行有值的行
                     um = Appexcel.Sheets("评估结果汇总表").Cells(Appexcel.Rows.Count, 1).End(-4162).Row
                     po = Appexcel.Workbooks.Item(ij).Sheets("评估结果汇总表").Cells(um, 1).value
+                    If um < 8 Then po = 0
                     cou = Appexcel.Workbooks.Item(h_wbname).Sheets(sh_name).Cells(1, 2).value
                     '把工作薄锁定状态取消
                     Appexcel.Workbooks.Item(ij).Worksheets("评估结果汇总表").Unprotect("qwertyu123456789")
-                    Appexcel.Workbooks.Item(ij).Sheets("评估结果汇总表").Range("a" & um + 1).FormulaR1C1 = "=" & i + 1
+                    Appexcel.Workbooks.Item(ij).Sheets("评估结果汇总表").Range("a" & um + 1).FormulaR1C1 = "=" & po + 1
 
                     ' Column B links to A4 of the new sheet.
                     Appexcel.Worksheets("评估结果汇总表").Range("b" & um + 1).FormulaR1C1 = "=" & sh_name & "!R4C1"
@@ -372,8 +400,9 @@ Public Class 导入与合并
 
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
         Dim i As Int16
-        ' The first item's state decides the toggle: unchecked checks all, checked clears all. The
-        ' list must hold at least one item.
+        ' The first item's state decides the toggle: unchecked checks all, checked clears all. An
+        ' empty list has nothing to toggle.
+        If Me.CheckedListBox1.Items.Count = 0 Then Exit Sub
         If Me.CheckedListBox1.GetItemChecked(0) = False Then
             For i = 0 To Me.CheckedListBox1.Items.Count - 1
                 Me.CheckedListBox1.SetItemChecked(i, True)

@@ -39,7 +39,7 @@ Public Class MergeTests
         Dim copy = App.Worksheets("张三")
         Assert.Equal({"张三", "编号-张三", 14.0, 13.0, 700.0}, {copy.Range("c5").Value, copy.Range("g4").Value, copy.Range("b1").Value, copy.Range("a13").Value, copy.Range("g14").Value})
         Dim summary = App.Worksheets("评估结果汇总表")
-        Assert.Equal({1.0, "编号-张三", "张三", 700.0, "资产"}, {"a", "b", "c", "d", "e"}.Select(Function(c) summary.Range(c & "9").Value))
+        Assert.Equal({2.0, "编号-张三", "张三", 700.0, "资产"}, {"a", "b", "c", "d", "e"}.Select(Function(c) summary.Range(c & "9").Value))
         Assert.Equal("=张三!R14C7", summary.Range("d9").FormulaR1C1)
         Assert.Equal("李四", summary.Range("c10").Value)
     End Sub
@@ -66,8 +66,22 @@ Public Class MergeTests
     End Sub
 
     <Fact>
-    Public Sub AThirdWorkbookTheWrongTypeOrNothingTickedMergeNothing()
-        TwoProjects(True, "赵六")
+    Public Sub AThirdWorkbookTheWrongTypeATakenNameOrNothingTickedMergeNothing()
+        ProjectTests.NewProject(True)
+        Click(Ribbon.Button19)
+        Application.OpenForms.OfType(Of pelralia.导入与合并)().Single().Button2.PerformClick()
+        Reset()
+        TwoProjects(True, "李四")
+        For Each oldVersion In {False, True}
+            Click(Ribbon.Button19)
+            Dim taken = Application.OpenForms.OfType(Of pelralia.导入与合并)().Single()
+            taken.CheckedListBox1.SetItemChecked(0, False)
+            taken.CheckBox1.Checked = oldVersion
+            Answering(AddressOf taken.Button1.PerformClick, "OK", "OK")
+            Assert.Contains("[李四]", Messages(Messages.Count - 2))
+        Next
+        Assert.Equal(6, App.Sheets.Count)
+        Assert.Null(App.Worksheets("评估结果汇总表").Range("c9").Value)
         Merge(True, False, "OK")
         Assert.Contains("不是房产征收分户表格", Messages.Last())
         Application.OpenForms.OfType(Of pelralia.导入与合并)().Single().Close()
