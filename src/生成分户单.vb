@@ -66,9 +66,9 @@ Public Class 生成分户单
                 ' (1).
                 Appexcel.ActiveWorkbook.Sheets("评估结果汇总表").Range("C" & i + 8).Font.ColorIndex = IIf(Me.CheckedListBox1.GetItemChecked(i), 3, 1)
             Next i
-            ' G1 becomes a count of non-empty F cells in rows 8 to 9000. A count of zero means
-            ' there is nothing to generate.
-            Appexcel.Sheets("评估结果汇总表").Range("g1").value = "= COUNTA(f8:f9000)"
+            ' G1 becomes a count of the ticks in G, rows 8 to 9000. A count of zero means there is
+            ' nothing to generate.
+            Appexcel.Sheets("评估结果汇总表").Range("g1").value = "= COUNTA(g8:g9000)"
             resultNumr = Appexcel.Sheets("评估结果汇总表").Range("g1").value
             Appexcel.Sheets("评估结果汇总表").Protect("qwertyu123456789", DrawingObjects:=True, Contents:=True, Scenarios:=True, AllowFormattingCells:=True)
             If Appexcel.Worksheets("评估结果汇总表").Range("G1").value = 0 Then
@@ -103,11 +103,13 @@ Public Class 生成分户单
     Public Sub 生成资产word估价分户单1()
         Appexcel.Application.StatusBar = "分户报告正在生成中......"
         Dim i%, j%, p%, address$, resultNum%, rowNum%
+        Dim startedWord As Boolean
         rowNum = Appexcel.Sheets("评估结果汇总表").Cells(Appexcel.Rows.Count, 1).End(-4162).Row
 
         ' If Word is already running, that instance is reused; otherwise a new one is started.
         If Diagnostics.Process.GetProcessesByName("WINWORD").Length = 0 Then
             wdApp = CreateObject("Word.Application")
+            startedWord = True
         Else
             wdApp = GetObject(, "Word.Application")
         End If
@@ -232,9 +234,8 @@ Public Class 生成分户单
                 Appexcel.Sheets("评估结果汇总表").Protect("qwertyu123456789", DrawingObjects:=True, Contents:=True, Scenarios:=True, AllowFormattingCells:=True)
             End With
 
-            ' This closes Word even when it was an instance that was already running before
-            ' generation started.
-            wdApp.Quit()
+            ' Only a Word that was started here is closed; the user's own stays open.
+            If startedWord Then wdApp.Quit()
             wdApp = Nothing
             MsgBox("本次资产分户报告共计[" & resultbeifen & "]份已经全部生成完毕。已经自动保存在系统更目录下名称[资产分户报告汇总]的文件夹中！ ", 64, "提示")
 
@@ -242,29 +243,33 @@ Public Class 生成分户单
             Appexcel.Application.StatusBar = False
 
         Catch ex As Exception
-            ' The status bar is handed back to Excel even when generation fails.
+            ' The status bar is handed back to Excel even when generation fails, and a Word started
+            ' here is closed without saving the report it was writing.
+            If startedWord Then wdApp.Quit(SaveChanges:=0)
             Appexcel.Application.StatusBar = False
             MsgBox(ex.ToString)
         End Try
     End Sub
     ''' <summary>
-    ''' This is the property version. With On Error Resume Next, a failing step is skipped and the
-    ''' loop continues, so a household may get an incomplete document without any message.
+    ''' This is the property version. A failing step ends the whole batch at Fail below, with the
+    ''' error shown instead of the completion message.
     ''' </summary>
     Public Sub 生成房产word估价分户单1()
 
         Dim i%, j%, p%, address$, resultNum%, rowNum%
+        Dim startedWord As Boolean
 
 
 
 
-        On Error Resume Next
+        On Error GoTo Fail
         Appexcel.Application.StatusBar = "分户报告文档正在为生成做准备..."
 
 
         rowNum = Appexcel.Sheets("评估结果汇总表").Cells(Appexcel.Rows.Count, 1).End(-4162).Row
         If Diagnostics.Process.GetProcessesByName("WINWORD").Length = 0 Then
             wdApp = CreateObject("Word.Application")
+            startedWord = True
         Else
             wdApp = GetObject(, "Word.Application")
         End If
@@ -317,7 +322,7 @@ Public Class 生成分户单
                     wdApp.Selection.TypeText("" & Appexcel.Sheets(address).Cells(6, 2).value)
                     wdApp.Selection.GoTo(What:=-1, Name:="征收编号")
                     ' A blank B7 is printed as "---" so the field is never left empty.
-                    If Appexcel.Sheets(address).Cells(7, 2).value.ToString = "" Then
+                    If "" & Appexcel.Sheets(address).Cells(7, 2).value = "" Then
                         wdApp.Selection.TypeText("---")
                     Else
                         wdApp.Selection.TypeText("" & Appexcel.Sheets(address).Cells(7, 2).value)
@@ -366,12 +371,16 @@ Public Class 生成分户单
             resultbeifen = Appexcel.Sheets("评估结果汇总表").Range("g1").value
             Appexcel.Sheets("评估结果汇总表").Protect("qwertyu123456789", DrawingObjects:=True, Contents:=True, Scenarios:=True, AllowFormattingCells:=True)
         End With
-        wdApp.Quit()
+        If startedWord Then wdApp.Quit()
         wdApp = Nothing
 
         MsgBox("本次房产分户报告共计[" & resultbeifen & "]份已经全部生成完毕。已经自动保存在系统更目录下名称[房产分户报告汇总]的文件夹中！ ", 64, "提示")
         Appexcel.Application.StatusBar = False
-
+        Exit Sub
+Fail:
+        If startedWord Then wdApp.Quit(SaveChanges:=0)
+        Appexcel.Application.StatusBar = False
+        MsgBox(Err.GetException().ToString)
     End Sub
 
     ''' <summary>

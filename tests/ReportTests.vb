@@ -57,7 +57,7 @@ Public Class ReportTests
     End Sub
 
     <Fact>
-    Public Sub BuildingReportsFormatAmountsAndDatesAndMarkABlankNumber()
+    Public Sub BuildingReportsFormatAmountsAndDatesMarkABlankNumberAndReportAFailure()
         ProjectTests.NewProject(False, "王五")
         Fill(App.Worksheets("参数"), "b8", "江城区政府", "b9", "江北一期", "b10", "征收补偿", "b11", New Date(2020, 6, 1), "b12", "市场价值")
         Fill(App.Worksheets("王五"), "a17", 1, "b17", "江北路1号", "e17", 5000, "f17", 450000, "e26", New Date(2020, 7, 1), "b24", "无")
@@ -70,6 +70,9 @@ Public Class ReportTests
                      {"分户报告编号", "征收人", "征收范围", "征收编号", "估价目的", "被征收人", "价值时点", "价值类型", "合计", "其他事项", "报告日期"}.Select(Function(k) fields(k)))
         Assert.Equal(7, rows.Count)
         Assert.Equal({"1", "江北路1号", "", "", "5,000.00", "450,000.00"}, rows(1))
+        App.Worksheets("王五").Name = "王六"
+        Answering(AddressOf OpenForm().Button1.PerformClick, "OK")
+        Assert.DoesNotContain("已经全部生成完毕", Messages.Last())
     End Sub
 
     <Fact>

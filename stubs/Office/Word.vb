@@ -28,7 +28,8 @@ Namespace Microsoft.Office.Interop.Word
         Public Sub Activate()
         End Sub
 
-        Public Sub Quit()
+        ' Open documents are closed unsaved.
+        Public Sub Quit(Optional ByVal SaveChanges As Object = Nothing)
             Documents.Open_.ToList().ForEach(Sub(d) d.Close())
         End Sub
     End Class
