@@ -66,9 +66,7 @@ Module Module1
             ' A name that Excel refuses (too long, a forbidden character, or another sheet's name in
             ' any case) leaves the copy under its own name: it is removed and nothing is written.
             If Appexcel.ActiveSheet.Name <> XMMC Then
-                Appexcel.DisplayAlerts = False
-                Appexcel.ActiveSheet.Delete()
-                Appexcel.DisplayAlerts = True
+                Shanchufuben()
                 Appexcel.Sheets("资产").Visible = False
                 Appexcel.Application.ScreenUpdating = True
                 MsgBox("录入的被征收人名称不能作为工作表名称，请重新录入新的被征收人名称！", vbOKOnly + vbExclamation, "名称无效提示")
@@ -157,9 +155,7 @@ Module Module1
 
             Appexcel.ActiveSheet.Name = XMMC
             If Appexcel.ActiveSheet.Name <> XMMC Then
-                Appexcel.DisplayAlerts = False
-                Appexcel.ActiveSheet.Delete()
-                Appexcel.DisplayAlerts = True
+                Shanchufuben()
                 Appexcel.Sheets("房产").Visible = False
                 Appexcel.Application.ScreenUpdating = True
                 MsgBox("录入的被征收人名称不能作为工作表名称，请重新录入新的被征收人名称！", vbOKOnly + vbExclamation, "名称无效提示")
@@ -283,6 +279,14 @@ Module Module1
             End If
         End If
 
+    End Sub
+
+    ' Deletes the active sheet, a template copy that could not take a household's name, without
+    ' Excel asking first.
+    Public Sub Shanchufuben()
+        Appexcel.DisplayAlerts = False
+        Appexcel.ActiveSheet.Delete()
+        Appexcel.DisplayAlerts = True
     End Sub
 
     ' The 参数 sheet holds 评估机构 in B1 and a project's five parameters in column B from row

@@ -120,9 +120,7 @@ Public Class 导入与合并
                     ' A name that the active workbook already holds gives the copy Excel's own name,
                     ' such as "张三 (2)": the copy is removed and the household is not merged.
                     If Appexcel.ActiveSheet.Name <> sh_name Then
-                        Appexcel.DisplayAlerts = False
-                        Appexcel.ActiveSheet.Delete()
-                        Appexcel.DisplayAlerts = True
+                        Shanchufuben()
                         MsgBox("当前项目表中已经存在名称为[" & sh_name & "]的工作表，该分户表没有合并！", MsgBoxStyle.Information, "提示")
                         Continue For
                     End If
@@ -199,9 +197,7 @@ Public Class 导入与合并
                                      Scenarios:=True, AllowFormattingCells:=True)
                     ' A copy that could not take the name is removed, as in the old-version path.
                     If Appexcel.ActiveSheet.Name <> sh_name Then
-                        Appexcel.DisplayAlerts = False
-                        Appexcel.ActiveSheet.Delete()
-                        Appexcel.DisplayAlerts = True
+                        Shanchufuben()
                         Appexcel.Application.ScreenUpdating = True
                         Appexcel.Application.StatusBar = False
                         MsgBox("当前项目表中已经存在名称为[" & sh_name & "]的工作表，该分户表没有合并！", MsgBoxStyle.Information, "提示")
@@ -324,9 +320,7 @@ Public Class 导入与合并
                     Appexcel.Worksheets("房产").Protect("qwertyu123456789", DrawingObjects:=True, Contents:=True, _
                                      Scenarios:=True, AllowFormattingCells:=True)
                     If Appexcel.ActiveSheet.Name <> sh_name Then
-                        Appexcel.DisplayAlerts = False
-                        Appexcel.ActiveSheet.Delete()
-                        Appexcel.DisplayAlerts = True
+                        Shanchufuben()
                         Appexcel.Application.ScreenUpdating = True
                         MsgBox("当前项目表中已经存在名称为[" & sh_name & "]的工作表，该分户表没有合并！", MsgBoxStyle.Information, "提示")
                         Continue For
