@@ -166,7 +166,7 @@ Module Module1
             Appexcel.Sheets("房产").Visible = False
             Appexcel.Worksheets("房产").Protect(MyPassword, DrawingObjects:=True, Contents:=True, Scenarios:=True, AllowFormattingCells:=True)
             Appexcel.Worksheets("评估结果汇总表").Unprotect(MyPassword)
-            If RowsCount < "8" Then
+            If RowsCount < 8 Then
                 Appexcel.Worksheets("评估结果汇总表").Range("a" & RowsCount + 1).value = 1
                 Appexcel.Worksheets("评估结果汇总表").Range("b" & RowsCount + 1).value = FHBGKH
                 Appexcel.Worksheets("评估结果汇总表").Range("c" & RowsCount + 1).value = XMMC

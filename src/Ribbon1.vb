@@ -200,16 +200,15 @@ Public Class Ribbon1
     End Sub
     ''撤销保护
     Private Sub Button15_Click(ByVal sender As System.Object, ByVal e As RibbonControlEventArgs) Handles Button15.Click
-        Dim rs As String
+        Dim rs As MsgBoxResult
         On Error Resume Next
         If Appexcel.Worksheets("参数").Range("a1").value <> "江城资产" Then
             Exit Sub
         End If
         rs = MsgBox("是否对当前评估表进行撤销保护？" + vbLf + vbLf + "点[是]将撤销当前项目表的保护" + vbLf & vbLf & _
                     "点[否]取消撤销保护并对当前表进行保护。 ", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "撤销保护向导")
-        ' rs holds the MsgBoxResult as text, and MsgBoxResult.Yes is 6. Choosing No re-protects
-        ' the active sheet instead.
-        If rs = 6 Then
+        ' Choosing No re-protects the active sheet instead.
+        If rs = MsgBoxResult.Yes Then
             ' Acts on whichever sheet is active; the check above only tests for the project
             ' marker.
             Appexcel.ActiveSheet.Unprotect(Password:="qwertyu123456789")

@@ -30,9 +30,9 @@ Public Class 导入与合并
                     '定义工作薄名成员 等于工作薄的名字
                     wbname = Appexcel.Workbooks.Item(i).Name
                     Dim wbname2 As String = Appexcel.ActiveWorkbook.Name
-                    ' -4162 is xlUp, so this is the last row with a value in column C of the other
-                    ' workbook's summary sheet. It is only the loop's upper bound.
-                    Dim k As Integer = (Appexcel.Workbooks.Item(wbname).Sheets("评估结果汇总表").Cells(Appexcel.Rows.Count, 3).End(-4162).Row)
+                    ' The last row with a value in column C of the other workbook's summary sheet. It
+                    ' is only the loop's upper bound.
+                    Dim k As Integer = (Appexcel.Workbooks.Item(wbname).Sheets("评估结果汇总表").Cells(Appexcel.Rows.Count, 3).End(Excel.XlDirection.xlUp).Row)
                     ' Household rows start at row 8. The first empty B cell ends the list, even if
                     ' column C has values further down.
                     For p = 8 To k
@@ -126,7 +126,7 @@ Public Class 导入与合并
                     End If
                     ' The new summary row goes at um+1, under the last value in column A of the
                     ' active workbook's summary sheet.
-                    um = Appexcel.Sheets("评估结果汇总表").Cells(Appexcel.Rows.Count, 1).End(-4162).Row
+                    um = Appexcel.Sheets("评估结果汇总表").Cells(Appexcel.Rows.Count, 1).End(Excel.XlDirection.xlUp).Row
                     po = Appexcel.Sheets("评估结果汇总表").Cells(um, 1).value
                     ' Above row 8 is the header 序号: the summary has no household yet.
                     If um < 8 Then po = 0
@@ -204,7 +204,7 @@ Public Class 导入与合并
                         Continue For
                     End If
                     '查找最后一行有值的行
-                    um = Appexcel.Sheets("评估结果汇总表").Cells(Appexcel.Rows.Count, 1).End(-4162).Row
+                    um = Appexcel.Sheets("评估结果汇总表").Cells(Appexcel.Rows.Count, 1).End(Excel.XlDirection.xlUp).Row
                     po = Appexcel.Workbooks.Item(ij).Sheets("评估结果汇总表").Cells(um, 1).value
                     If um < 8 Then po = 0
                     cou = Appexcel.Workbooks.Item(h_wbname).Sheets(sh_name).Cells(1, 2).value
@@ -326,7 +326,7 @@ Public Class 导入与合并
                         Continue For
                     End If
                     '查找最后一行有值的行
-                    um = Appexcel.Sheets("评估结果汇总表").Cells(Appexcel.Rows.Count, 1).End(-4162).Row
+                    um = Appexcel.Sheets("评估结果汇总表").Cells(Appexcel.Rows.Count, 1).End(Excel.XlDirection.xlUp).Row
                     po = Appexcel.Workbooks.Item(ij).Sheets("评估结果汇总表").Cells(um, 1).value
                     If um < 8 Then po = 0
                     cou = Appexcel.Workbooks.Item(h_wbname).Sheets(sh_name).Cells(1, 2).value

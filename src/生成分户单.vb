@@ -3,9 +3,8 @@ Public Class 生成分户单
     Private Sub 生成分户单_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim i%, rowNum%
         On Error Resume Next
-        ' -4162 is Excel's xlUp, so this finds the last non-empty cell in column A, searching up
-        ' from the bottom of the sheet.
-        rowNum = Appexcel.Sheets("评估结果汇总表").Cells(Appexcel.Rows.Count, 1).End(-4162).Row
+        ' The last non-empty cell in column A, searching up from the bottom of the sheet.
+        rowNum = Appexcel.Sheets("评估结果汇总表").Cells(Appexcel.Rows.Count, 1).End(Excel.XlDirection.xlUp).Row
         ' Household rows start at row 8, and loading stops at the first blank name in column C.
         ' List index n therefore matches sheet row n + 8, which Button1_Click relies on.
         For i = 8 To rowNum
@@ -49,7 +48,7 @@ Public Class 生成分户单
         On Error Resume Next
         ' A1 on the 参数 sheet must hold this marker, or nothing is written or generated.
         If Appexcel.Worksheets("参数").Range("a1").value <> "江城资产" Then
-            MsgBox("当前表不是征收资产的标准分户表，无法继续！", 64, "提示")
+            MsgBox("当前表不是征收资产的标准分户表，无法继续！", MsgBoxStyle.Information, "提示")
         Else
             ' The summary sheet is protected, so it is unlocked only while columns F, G and C are
             ' written, then locked again below.
@@ -72,13 +71,13 @@ Public Class 生成分户单
             resultNumr = Appexcel.Sheets("评估结果汇总表").Range("g1").value
             Appexcel.Sheets("评估结果汇总表").Protect("qwertyu123456789", DrawingObjects:=True, Contents:=True, Scenarios:=True, AllowFormattingCells:=True)
             If Appexcel.Worksheets("评估结果汇总表").Range("G1").value = 0 Then
-                MsgBox("没有选择任何生成的对象！请重新选择或关闭。", 64, "提示")
+                MsgBox("没有选择任何生成的对象！请重新选择或关闭。", MsgBoxStyle.Information, "提示")
             Else
                 If Me.RadioButton1.Checked = True Then
                     ' The chosen report kind must agree with E8, or generation stops before the
                     ' form closes.
                     If Appexcel.Worksheets("评估结果汇总表").Range("e8").value = "房产" Then
-                        MsgBox("当前表不是资产产征收分户表格，请重新选择生成的类型或打开资产征收表格然后再使用本功能！", 64, "提示")
+                        MsgBox("当前表不是资产产征收分户表格，请重新选择生成的类型或打开资产征收表格然后再使用本功能！", MsgBoxStyle.Information, "提示")
                         Exit Sub
                     End If
                     Me.Close()
@@ -86,7 +85,7 @@ Public Class 生成分户单
                 End If
                 If Me.RadioButton2.Checked = True Then
                     If Appexcel.Worksheets("评估结果汇总表").Range("e8").value = "资产" Then
-                        MsgBox("当前表不是房产征收分户表格，请重新选择生成的类型或打开房产征收表格然后再使用本功能！", 64, "提示")
+                        MsgBox("当前表不是房产征收分户表格，请重新选择生成的类型或打开房产征收表格然后再使用本功能！", MsgBoxStyle.Information, "提示")
                         Exit Sub
                     End If
                     Me.Close()
@@ -104,7 +103,7 @@ Public Class 生成分户单
         Appexcel.Application.StatusBar = "分户报告正在生成中......"
         Dim i%, j%, p%, address$, resultNum%, rowNum%
         Dim startedWord As Boolean
-        rowNum = Appexcel.Sheets("评估结果汇总表").Cells(Appexcel.Rows.Count, 1).End(-4162).Row
+        rowNum = Appexcel.Sheets("评估结果汇总表").Cells(Appexcel.Rows.Count, 1).End(Excel.XlDirection.xlUp).Row
 
         ' If Word is already running, that instance is reused; otherwise a new one is started.
         If Diagnostics.Process.GetProcessesByName("WINWORD").Length = 0 Then
@@ -237,7 +236,7 @@ Public Class 生成分户单
             ' Only a Word that was started here is closed; the user's own stays open.
             If startedWord Then wdApp.Quit()
             wdApp = Nothing
-            MsgBox("本次资产分户报告共计[" & resultbeifen & "]份已经全部生成完毕。已经自动保存在系统更目录下名称[资产分户报告汇总]的文件夹中！ ", 64, "提示")
+            MsgBox("本次资产分户报告共计[" & resultbeifen & "]份已经全部生成完毕。已经自动保存在系统更目录下名称[资产分户报告汇总]的文件夹中！ ", MsgBoxStyle.Information, "提示")
 
 
             Appexcel.Application.StatusBar = False
@@ -266,7 +265,7 @@ Public Class 生成分户单
         Appexcel.Application.StatusBar = "分户报告文档正在为生成做准备..."
 
 
-        rowNum = Appexcel.Sheets("评估结果汇总表").Cells(Appexcel.Rows.Count, 1).End(-4162).Row
+        rowNum = Appexcel.Sheets("评估结果汇总表").Cells(Appexcel.Rows.Count, 1).End(Excel.XlDirection.xlUp).Row
         If Diagnostics.Process.GetProcessesByName("WINWORD").Length = 0 Then
             wdApp = CreateObject("Word.Application")
             startedWord = True
@@ -374,7 +373,7 @@ Public Class 生成分户单
         If startedWord Then wdApp.Quit()
         wdApp = Nothing
 
-        MsgBox("本次房产分户报告共计[" & resultbeifen & "]份已经全部生成完毕。已经自动保存在系统更目录下名称[房产分户报告汇总]的文件夹中！ ", 64, "提示")
+        MsgBox("本次房产分户报告共计[" & resultbeifen & "]份已经全部生成完毕。已经自动保存在系统更目录下名称[房产分户报告汇总]的文件夹中！ ", MsgBoxStyle.Information, "提示")
         Appexcel.Application.StatusBar = False
         Exit Sub
 Fail:
