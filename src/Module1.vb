@@ -12,15 +12,12 @@ Module Module1
     Public Const ZSB_NAME As String = "黑龙江华天金宇资产评估有限公司"
     Public Const ASB_NAME As String = "priletec有限公司哈尔滨分公司"
     Public Appexcel As Excel.Application = Globals.ThisAddIn.Application
-    Dim wdApp
 
     Public Sub Charuzichanfenhubiao()
         Dim XMMC As String, FHBGKH As String, RowsCount As Integer
         Dim CurrentRow As Integer
-        Dim MyFlag As Boolean
         Dim CurrName
 
-        MyFlag = True
         On Error Resume Next
         If Appexcel.Worksheets("参数").Range("a1").value <> APP_NAME Then
             MsgBox("当前表无法执行本功能，请新建一个分户项目表然后再点击该功能按钮！", vbOKOnly + vbInformation, "提示")
@@ -114,10 +111,7 @@ Module Module1
     Public Sub Charufangchanfenhubiao()
         Dim XMMC As String, FHBGKH As String, RowsCount As Integer
         Dim CurrentRow As Integer
-        Dim MyFlag As Boolean
         Dim CurrName
-
-        MyFlag = True
 
         On Error Resume Next
         If Appexcel.Worksheets("参数").Range("a1").value <> APP_NAME Then
@@ -192,8 +186,6 @@ Module Module1
 
     Public Sub Charows()
         Dim TempStr As String, 当前行 As Integer, TempRows As Integer
-        Dim MyFlag As Boolean
-        MyFlag = True
 
         On Error Resume Next
         If Appexcel.Worksheets("参数").Range("a1").value <> APP_NAME Then
@@ -228,8 +220,7 @@ Module Module1
     Public Sub InsertRowDelete()
         Dim 单元格地址 As Object, 第1行 As Object, 第2行 As Object
         Dim TempStr As Object
-        Dim MyFlag As Boolean, MsgString
-        MyFlag = True
+        Dim MsgString
 
         On Error Resume Next
         If Appexcel.Worksheets("参数").Range("a1").value <> APP_NAME Then

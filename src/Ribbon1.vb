@@ -9,12 +9,10 @@ Public Class Ribbon1
     '新建项目P1
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As RibbonControlEventArgs) Handles Button1.Click
         Try
-            Dim zhiXing As String
-            zhiXing = My.Settings.Wyhxx
             ' The setting is a String compared with a number, so VB converts it to Double. A
             ' non-numeric value raises an error that the Catch below reports. -1 marks first use:
             ' this click then only shows 用户信息 and creates no workbook.
-            If zhiXing = -1 Then
+            If My.Settings.Wyhxx = -1 Then
                 Appexcel.Application.StatusBar = "正在为您第一次使用江城征收系统做准备......"
                 MsgBox("您是第一次使用本征收评估系统，因此需要将您电脑当前的配置信息发送给我们。以便我们更好的改进！" + vbLf + vbLf + "仅首次创建项目时运行一次。" + vbLf + vbLf + "点[确定]继续", MsgBoxStyle.Information)
                 Dim Wyhnew = New 用户信息
@@ -53,11 +51,9 @@ Public Class Ribbon1
     ''房产建立项目
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As RibbonControlEventArgs) Handles Button2.Click
         Try
-            Dim zhiXing As String
-            zhiXing = My.Settings.Wyhxx
             ' Same flow as Button1_Click except for the E6 value and the form shown; keep the two
             ' in step.
-            If zhiXing = -1 Then
+            If My.Settings.Wyhxx = -1 Then
                 Appexcel.Application.StatusBar = "正在为您第一次使用江城征收系统做准备......"
                 MsgBox("您是第一次使用本征收评估系统，因此需要将您电脑当前的配置信息发送给我们。以便我们更好的改进！" + vbLf + vbLf + "仅首次创建项目时运行一次。" + vbLf + vbLf + "点[确定]继续", MsgBoxStyle.Information)
                 Dim Wyhnew = New 用户信息

@@ -8,18 +8,14 @@ Public Class 导入与合并
     ''' <remarks></remarks>
     Private Sub 导入与合并_Load(sender As Object, e As EventArgs) Handles Me.Load
         Dim p As Integer
-        Dim d As Integer
         Dim wbname As String
         Dim i As Integer
-        Dim xml As Boolean = True
         ' Any failing Excel call is skipped and the next statement runs, so a missing sheet or
         ' workbook leaves the list short rather than stopping the form.
         On Error Resume Next   '如果遇到错误,忽略掉
-        Dim sgw As Integer
-        sgw = Appexcel.Workbooks.Count
         ' The check fires only at the third workbook. Households from the first two may already be
         ' in the list when OK is disabled.
-        For i = 1 To sgw
+        For i = 1 To Appexcel.Workbooks.Count
             If i > 2 Then
                 Button1.Enabled = False
                 MsgBox("打开的工作薄不能超过2个，请关闭一个工作薄后在使用本功能！", MsgBoxStyle.Information, "提示")
@@ -29,7 +25,6 @@ Public Class 导入与合并
                 If Appexcel.Workbooks.Item(i).Name <> Appexcel.ActiveWorkbook.Name Then
                     '定义工作薄名成员 等于工作薄的名字
                     wbname = Appexcel.Workbooks.Item(i).Name
-                    Dim wbname2 As String = Appexcel.ActiveWorkbook.Name
                     ' The last row with a value in column C of the other workbook's summary sheet. It
                     ' is only the loop's upper bound.
                     Dim k As Integer = (Appexcel.Workbooks.Item(wbname).Sheets("评估结果汇总表").Cells(Appexcel.Rows.Count, 3).End(Excel.XlDirection.xlUp).Row)
@@ -69,28 +64,21 @@ Public Class 导入与合并
         Dim n As Integer
         Dim im As Integer
         Dim zichan As Integer
-        Dim cou
         Dim i As Integer
         Dim h_wbname
         Dim sh_name
         Dim ij
-        Dim ip
-        Dim xml As Boolean = True
         ' Errors are skipped statement by statement. A household whose copy cannot take its name
         ' is removed again below, before any summary row is written for it.
         On Error Resume Next   '如果遇到错误,忽略掉
         '激活工作薄的名赋值
         ij = Appexcel.ActiveWorkbook.Name
-        '激活工作表名赋值
-        ip = Appexcel.ActiveSheet.Name
 
-        Dim sgw As Integer
-        sgw = Appexcel.Workbooks.Count
 
         Dim pwg As Integer
         ' With exactly two workbooks open, this is the one that is not active. With more, the last
         ' non-active one wins.
-        For pwg = 1 To sgw
+        For pwg = 1 To Appexcel.Workbooks.Count
             If Appexcel.Workbooks.Item(pwg).Name <> Appexcel.ActiveWorkbook.Name Then
                 h_wbname = Appexcel.Workbooks.Item(pwg).Name
             End If
@@ -130,7 +118,6 @@ Public Class 导入与合并
                     po = Appexcel.Sheets("评估结果汇总表").Cells(um, 1).value
                     ' Above row 8 is the header 序号: the summary has no household yet.
                     If um < 8 Then po = 0
-                    cou = Appexcel.Workbooks.Item(h_wbname).Sheets(sh_name).Cells(1, 2).value
                     Appexcel.Worksheets("评估结果汇总表").Unprotect("qwertyu123456789")
                     ' The number is the previous A value plus one, written as a constant formula.
                     ' For example, 5 above gives "=6", and an empty summary "=1".
@@ -207,7 +194,6 @@ Public Class 导入与合并
                     um = Appexcel.Sheets("评估结果汇总表").Cells(Appexcel.Rows.Count, 1).End(Excel.XlDirection.xlUp).Row
                     po = Appexcel.Workbooks.Item(ij).Sheets("评估结果汇总表").Cells(um, 1).value
                     If um < 8 Then po = 0
-                    cou = Appexcel.Workbooks.Item(h_wbname).Sheets(sh_name).Cells(1, 2).value
                     '把工作薄锁定状态取消
                     Appexcel.Workbooks.Item(ij).Worksheets("评估结果汇总表").Unprotect("qwertyu123456789")
                     ' As in the old-version path, the number follows the previous summary row.
@@ -329,7 +315,6 @@ Public Class 导入与合并
                     um = Appexcel.Sheets("评估结果汇总表").Cells(Appexcel.Rows.Count, 1).End(Excel.XlDirection.xlUp).Row
                     po = Appexcel.Workbooks.Item(ij).Sheets("评估结果汇总表").Cells(um, 1).value
                     If um < 8 Then po = 0
-                    cou = Appexcel.Workbooks.Item(h_wbname).Sheets(sh_name).Cells(1, 2).value
                     '把工作薄锁定状态取消
                     Appexcel.Workbooks.Item(ij).Worksheets("评估结果汇总表").Unprotect("qwertyu123456789")
                     Appexcel.Workbooks.Item(ij).Sheets("评估结果汇总表").Range("a" & um + 1).FormulaR1C1 = "=" & po + 1

@@ -44,7 +44,7 @@ Public Class 生成分户单
     End Sub
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
-        Dim resultNumr%, i%
+        Dim i%
         On Error Resume Next
         ' A1 on the 参数 sheet must hold this marker, or nothing is written or generated.
         If Appexcel.Worksheets("参数").Range("a1").value <> "江城资产" Then
@@ -68,7 +68,6 @@ Public Class 生成分户单
             ' G1 becomes a count of the ticks in G, rows 8 to 9000. A count of zero means there is
             ' nothing to generate.
             Appexcel.Sheets("评估结果汇总表").Range("g1").value = "= COUNTA(g8:g9000)"
-            resultNumr = Appexcel.Sheets("评估结果汇总表").Range("g1").value
             Appexcel.Sheets("评估结果汇总表").Protect("qwertyu123456789", DrawingObjects:=True, Contents:=True, Scenarios:=True, AllowFormattingCells:=True)
             If Appexcel.Worksheets("评估结果汇总表").Range("G1").value = 0 Then
                 MsgBox("没有选择任何生成的对象！请重新选择或关闭。", MsgBoxStyle.Information, "提示")
@@ -115,9 +114,6 @@ Public Class 生成分户单
 
         Try
             Dim resultbeifen As Integer
-            ' This is a placeholder count. It is replaced after the loop by the number of ticked G
-            ' cells.
-            resultbeifen = rowNum - 7
 
             With Appexcel
                 For i = 8 To rowNum
@@ -275,7 +271,6 @@ Public Class 生成分户单
 
 
         Dim resultbeifen As Integer
-        resultbeifen = rowNum - 7
 
         With Appexcel
             For i = 8 To rowNum
