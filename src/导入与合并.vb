@@ -54,33 +54,33 @@ Public Class 导入与合并
     End Sub
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
-        Dim po
-        Dim um As Integer
-        Dim xuzhu As Integer
-        Dim x1 As Integer
-        Dim z As Integer
-        Dim jisuan As Integer
-        Dim erp As Integer
+        Dim lastNo
+        Dim rowNum As Integer
+        Dim headerRow As Integer
+        Dim totalRow As Integer
+        Dim itemRows As Integer
+        Dim addRows As Integer
+        Dim copyTotalRow As Integer
         Dim n As Integer
         Dim im As Integer
-        Dim zichan As Integer
+        Dim resultNum As Integer
         Dim i As Integer
         Dim h_wbname
         Dim sh_name
-        Dim ij
+        Dim act_wbname
         ' Errors are skipped statement by statement. A household whose copy cannot take its name
         ' is removed again below, before any summary row is written for it.
         On Error Resume Next   '如果遇到错误,忽略掉
         '激活工作薄的名赋值
-        ij = Appexcel.ActiveWorkbook.Name
+        act_wbname = Appexcel.ActiveWorkbook.Name
 
 
-        Dim pwg As Integer
+        Dim wbIndex As Integer
         ' With exactly two workbooks open, this is the one that is not active. With more, the last
         ' non-active one wins.
-        For pwg = 1 To Appexcel.Workbooks.Count
-            If Appexcel.Workbooks.Item(pwg).Name <> Appexcel.ActiveWorkbook.Name Then
-                h_wbname = Appexcel.Workbooks.Item(pwg).Name
+        For wbIndex = 1 To Appexcel.Workbooks.Count
+            If Appexcel.Workbooks.Item(wbIndex).Name <> Appexcel.ActiveWorkbook.Name Then
+                h_wbname = Appexcel.Workbooks.Item(wbIndex).Name
             End If
         Next
 
@@ -112,30 +112,30 @@ Public Class 导入与合并
                         MsgBox("当前项目表中已经存在名称为[" & sh_name & "]的工作表，该分户表没有合并！", MsgBoxStyle.Information, "提示")
                         Continue For
                     End If
-                    ' The new summary row goes at um+1, under the last value in column A of the
+                    ' The new summary row goes at rowNum+1, under the last value in column A of the
                     ' active workbook's summary sheet.
-                    um = Appexcel.Sheets("评估结果汇总表").Cells(Appexcel.Rows.Count, 1).End(Excel.XlDirection.xlUp).Row
-                    po = Appexcel.Sheets("评估结果汇总表").Cells(um, 1).value
+                    rowNum = Appexcel.Sheets("评估结果汇总表").Cells(Appexcel.Rows.Count, 1).End(Excel.XlDirection.xlUp).Row
+                    lastNo = Appexcel.Sheets("评估结果汇总表").Cells(rowNum, 1).value
                     ' Above row 8 is the header 序号: the summary has no household yet.
-                    If um < 8 Then po = 0
+                    If rowNum < 8 Then lastNo = 0
                     Appexcel.Worksheets("评估结果汇总表").Unprotect("qwertyu123456789")
                     ' The number is the previous A value plus one, written as a constant formula.
                     ' For example, 5 above gives "=6", and an empty summary "=1".
-                    Appexcel.Worksheets("评估结果汇总表").Range("a" & um + 1).FormulaR1C1 = "=" & po + 1
-                    Appexcel.Worksheets("评估结果汇总表").Range("b" & um + 1).FormulaR1C1 = "=" & sh_name & "!R3C7"
-                    Appexcel.Worksheets("评估结果汇总表").Range("c" & um + 1).FormulaR1C1 = Appexcel.ActiveSheet.Name
+                    Appexcel.Worksheets("评估结果汇总表").Range("a" & rowNum + 1).FormulaR1C1 = "=" & lastNo + 1
+                    Appexcel.Worksheets("评估结果汇总表").Range("b" & rowNum + 1).FormulaR1C1 = "=" & sh_name & "!R3C7"
+                    Appexcel.Worksheets("评估结果汇总表").Range("c" & rowNum + 1).FormulaR1C1 = Appexcel.ActiveSheet.Name
 
                     ' The copied sheet keeps the source layout, so a row found here is also the
                     ' right row on the copy. If several cells match, the last one sets D.
-                    Dim ex As Object = Appexcel.Workbooks.Item(h_wbname).Sheets(sh_name).Range("a1: f1000")
+                    Dim searchRange As Object = Appexcel.Workbooks.Item(h_wbname).Sheets(sh_name).Range("a1: f1000")
                     ' The three spaces must match the cell text exactly.
                     Dim strFind As String = "合   计"
-                    For Each ky As Object In ex
-                        If CStr(ky.value) = strFind Then
-                            Appexcel.Worksheets("评估结果汇总表").Range("d" & um + 1).FormulaR1C1 = "=" & sh_name & "!R" & ky.Row & "C7"
+                    For Each cell As Object In searchRange
+                        If CStr(cell.value) = strFind Then
+                            Appexcel.Worksheets("评估结果汇总表").Range("d" & rowNum + 1).FormulaR1C1 = "=" & sh_name & "!R" & cell.Row & "C7"
                         End If
                     Next
-                    Appexcel.Worksheets("评估结果汇总表").Range("e" & um + 1).value = "资产"
+                    Appexcel.Worksheets("评估结果汇总表").Range("e" & rowNum + 1).value = "资产"
                 End If
             Next
 
@@ -154,11 +154,11 @@ Public Class 导入与合并
                 If Me.CheckedListBox1.GetItemChecked(i) = True Then
                     '定义表名赋值
                     sh_name = Me.CheckedListBox1.Items(i)
-                    '定义成员 等于 导入工作薄.工作表.等于x1的值
-                    xuzhu = Appexcel.Workbooks.Item(h_wbname).Sheets(sh_name).Range("a1").value
+                    '源表A1是表头行，B1是合计行
+                    headerRow = Appexcel.Workbooks.Item(h_wbname).Sheets(sh_name).Range("a1").value
                     ' A1 and B1 of the source are row numbers. For example, B1 = 15 copies C17 and
                     ' C18 into C14 and C15.
-                    x1 = Appexcel.Workbooks.Item(h_wbname).Sheets(sh_name).Range("b1").value
+                    totalRow = Appexcel.Workbooks.Item(h_wbname).Sheets(sh_name).Range("b1").value
                     '状态栏显示
                     Appexcel.Application.StatusBar = "正在导入：" & "[" & sh_name & "]"
                     '屏幕刷新 停止
@@ -177,8 +177,8 @@ Public Class 导入与合并
                     Appexcel.ActiveSheet.Range("a4").value = Appexcel.Workbooks.Item(h_wbname).Sheets(sh_name).Range("a4").value
                     Appexcel.ActiveSheet.Range("g4").value = Appexcel.Workbooks.Item(h_wbname).Sheets(sh_name).Range("g4").value
                     Appexcel.ActiveSheet.Range("c5").value = Appexcel.Workbooks.Item(h_wbname).Sheets(sh_name).Range("c5").value
-                    Appexcel.ActiveSheet.Range("c14").value = Appexcel.Workbooks.Item(h_wbname).Sheets(sh_name).Range("c" & x1 + 2).value
-                    Appexcel.ActiveSheet.Range("c15").value = Appexcel.Workbooks.Item(h_wbname).Sheets(sh_name).Range("c" & x1 + 3).value
+                    Appexcel.ActiveSheet.Range("c14").value = Appexcel.Workbooks.Item(h_wbname).Sheets(sh_name).Range("c" & totalRow + 2).value
+                    Appexcel.ActiveSheet.Range("c15").value = Appexcel.Workbooks.Item(h_wbname).Sheets(sh_name).Range("c" & totalRow + 3).value
                     Appexcel.Sheets("资产").Visible = False
                     Appexcel.Worksheets("资产").Protect("qwertyu123456789", DrawingObjects:=True, Contents:=True, _
                                      Scenarios:=True, AllowFormattingCells:=True)
@@ -191,50 +191,50 @@ Public Class 导入与合并
                         Continue For
                     End If
                     '查找最后一行有值的行
-                    um = Appexcel.Sheets("评估结果汇总表").Cells(Appexcel.Rows.Count, 1).End(Excel.XlDirection.xlUp).Row
-                    po = Appexcel.Workbooks.Item(ij).Sheets("评估结果汇总表").Cells(um, 1).value
-                    If um < 8 Then po = 0
+                    rowNum = Appexcel.Sheets("评估结果汇总表").Cells(Appexcel.Rows.Count, 1).End(Excel.XlDirection.xlUp).Row
+                    lastNo = Appexcel.Workbooks.Item(act_wbname).Sheets("评估结果汇总表").Cells(rowNum, 1).value
+                    If rowNum < 8 Then lastNo = 0
                     '把工作薄锁定状态取消
-                    Appexcel.Workbooks.Item(ij).Worksheets("评估结果汇总表").Unprotect("qwertyu123456789")
+                    Appexcel.Workbooks.Item(act_wbname).Worksheets("评估结果汇总表").Unprotect("qwertyu123456789")
                     ' As in the old-version path, the number follows the previous summary row.
-                    Appexcel.Workbooks.Item(ij).Sheets("评估结果汇总表").Range("a" & um + 1).FormulaR1C1 = "=" & po + 1
+                    Appexcel.Workbooks.Item(act_wbname).Sheets("评估结果汇总表").Range("a" & rowNum + 1).FormulaR1C1 = "=" & lastNo + 1
 
                     ' Column B gets a value here, not a link as in the old-version path.
-                    Appexcel.Worksheets("评估结果汇总表").Range("b" & um + 1).value = Appexcel.Workbooks.Item(h_wbname).Sheets(sh_name).Range("g4").value
-                    Appexcel.Worksheets("评估结果汇总表").Range("c" & um + 1).FormulaR1C1 = Appexcel.ActiveSheet.Name
-                    Appexcel.Worksheets("评估结果汇总表").Range("e" & um + 1).value = "资产"
+                    Appexcel.Worksheets("评估结果汇总表").Range("b" & rowNum + 1).value = Appexcel.Workbooks.Item(h_wbname).Sheets(sh_name).Range("g4").value
+                    Appexcel.Worksheets("评估结果汇总表").Range("c" & rowNum + 1).FormulaR1C1 = Appexcel.ActiveSheet.Name
+                    Appexcel.Worksheets("评估结果汇总表").Range("e" & rowNum + 1).value = "资产"
                     Appexcel.Application.ScreenUpdating = True
                     '把值复制到空行 比如 表a 表a1 表a2 表a3 前面表a1，表a2为空 表a3，表a4不为空 把表a3，表a4写入到空行
-                    z = x1 - xuzhu - 1
-                    ' The template holds 5 item rows. For example, A1 = 6 and B1 = 15 gives z = 8,
+                    itemRows = totalRow - headerRow - 1
+                    ' The template holds 5 item rows. For example, A1 = 6 and B1 = 15 gives itemRows = 8,
                     ' so 3 rows are inserted.
-                    If z > 5 Then
-                        jisuan = z - 5
-                        ' Rows are inserted above row erp-1 of the new sheet, taken from its B1
+                    If itemRows > 5 Then
+                        addRows = itemRows - 5
+                        ' Rows are inserted above row copyTotalRow-1 of the new sheet, taken from its B1
                         ' before any insert.
-                        erp = Appexcel.ActiveSheet.Cells(1, 2).value
+                        copyTotalRow = Appexcel.ActiveSheet.Cells(1, 2).value
                         Appexcel.ScreenUpdating = False
-                        For n = 1 To jisuan
+                        For n = 1 To addRows
                             ' The sheet is unprotected and protected again around each insert,
                             ' because a protected sheet refuses the row insert.
-                            Appexcel.Workbooks.Item(ij).Sheets(sh_name).Unprotect("qwertyu123456789")
+                            Appexcel.Workbooks.Item(act_wbname).Sheets(sh_name).Unprotect("qwertyu123456789")
                             ' Select works only on the active sheet. The new sheet is active
                             ' because the copy just made it so.
-                            Appexcel.Workbooks.Item(ij).Sheets(sh_name).Range("a" & erp - 1).Select()
+                            Appexcel.Workbooks.Item(act_wbname).Sheets(sh_name).Range("a" & copyTotalRow - 1).Select()
                             Appexcel.Selection.EntireRow.Insert()
-                            Appexcel.Workbooks.Item(ij).Sheets(sh_name).Protect("qwertyu123456789", DrawingObjects:=True, Contents:=True, _
+                            Appexcel.Workbooks.Item(act_wbname).Sheets(sh_name).Protect("qwertyu123456789", DrawingObjects:=True, Contents:=True, _
                             Scenarios:=True, AllowFormattingCells:=True)
                         Next
                         Appexcel.ScreenUpdating = True
                         ' B1 is read only after the inserts. The D link and the copy range use the
                         ' value that holds at that point.
-                        zichan = Appexcel.Workbooks.Item(ij).Sheets(sh_name).Range("b1").value
+                        resultNum = Appexcel.Workbooks.Item(act_wbname).Sheets(sh_name).Range("b1").value
                         ' Column D links to column G of the total row on the new sheet.
-                        Appexcel.Workbooks.Item(ij).Worksheets("评估结果汇总表").Range("d" & um + 1).FormulaR1C1 = "=" & sh_name & "!R" & zichan & "C7"
+                        Appexcel.Workbooks.Item(act_wbname).Worksheets("评估结果汇总表").Range("d" & rowNum + 1).FormulaR1C1 = "=" & sh_name & "!R" & resultNum & "C7"
 
-                        ' Rows 7 to zichan-1 are copied. Column E is skipped, and nothing is
-                        ' copied when zichan is 7 or less.
-                        For im = 7 To zichan - 1
+                        ' Rows 7 to resultNum-1 are copied. Column E is skipped, and nothing is
+                        ' copied when resultNum is 7 or less.
+                        For im = 7 To resultNum - 1
                             Appexcel.ActiveSheet.Range("a" & im).value = Appexcel.Workbooks.Item(h_wbname).Sheets(sh_name).Range("a" & im).value
                             Appexcel.ActiveSheet.Range("b" & im).value = Appexcel.Workbooks.Item(h_wbname).Sheets(sh_name).Range("b" & im).value
                             Appexcel.ActiveSheet.Range("c" & im).value = Appexcel.Workbooks.Item(h_wbname).Sheets(sh_name).Range("c" & im).value
@@ -246,9 +246,9 @@ Public Class 导入与合并
                         Next
 
                     Else
-                        zichan = Appexcel.Workbooks.Item(ij).Sheets(sh_name).Range("b1").value
-                        Appexcel.Workbooks.Item(ij).Worksheets("评估结果汇总表").Range("d" & um + 1).FormulaR1C1 = "=" & sh_name & "!R" & zichan & "C7"
-                        For im = 7 To zichan - 1
+                        resultNum = Appexcel.Workbooks.Item(act_wbname).Sheets(sh_name).Range("b1").value
+                        Appexcel.Workbooks.Item(act_wbname).Worksheets("评估结果汇总表").Range("d" & rowNum + 1).FormulaR1C1 = "=" & sh_name & "!R" & resultNum & "C7"
+                        For im = 7 To resultNum - 1
                             Appexcel.ActiveSheet.Range("a" & im).value = Appexcel.Workbooks.Item(h_wbname).Sheets(sh_name).Range("a" & im).value
                             Appexcel.ActiveSheet.Range("b" & im).value = Appexcel.Workbooks.Item(h_wbname).Sheets(sh_name).Range("b" & im).value
                             Appexcel.ActiveSheet.Range("c" & im).value = Appexcel.Workbooks.Item(h_wbname).Sheets(sh_name).Range("c" & im).value
@@ -280,9 +280,9 @@ Public Class 导入与合并
                 If Me.CheckedListBox1.GetItemChecked(i) = True Then
                     '定义表名赋值
                     sh_name = Me.CheckedListBox1.Items(i)
-                    '定义成员 等于 导入工作薄.工作表.等于x1的值
-                    xuzhu = Appexcel.Workbooks.Item(h_wbname).Sheets(sh_name).Range("a1").value
-                    x1 = Appexcel.Workbooks.Item(h_wbname).Sheets(sh_name).Range("b1").value
+                    '源表A1是表头行，B1是合计行
+                    headerRow = Appexcel.Workbooks.Item(h_wbname).Sheets(sh_name).Range("a1").value
+                    totalRow = Appexcel.Workbooks.Item(h_wbname).Sheets(sh_name).Range("b1").value
                     '标签显示
                     Me.Label1.Text = "[" & sh_name & "]"
                     '屏幕刷新 停止
@@ -312,38 +312,38 @@ Public Class 导入与合并
                         Continue For
                     End If
                     '查找最后一行有值的行
-                    um = Appexcel.Sheets("评估结果汇总表").Cells(Appexcel.Rows.Count, 1).End(Excel.XlDirection.xlUp).Row
-                    po = Appexcel.Workbooks.Item(ij).Sheets("评估结果汇总表").Cells(um, 1).value
-                    If um < 8 Then po = 0
+                    rowNum = Appexcel.Sheets("评估结果汇总表").Cells(Appexcel.Rows.Count, 1).End(Excel.XlDirection.xlUp).Row
+                    lastNo = Appexcel.Workbooks.Item(act_wbname).Sheets("评估结果汇总表").Cells(rowNum, 1).value
+                    If rowNum < 8 Then lastNo = 0
                     '把工作薄锁定状态取消
-                    Appexcel.Workbooks.Item(ij).Worksheets("评估结果汇总表").Unprotect("qwertyu123456789")
-                    Appexcel.Workbooks.Item(ij).Sheets("评估结果汇总表").Range("a" & um + 1).FormulaR1C1 = "=" & po + 1
+                    Appexcel.Workbooks.Item(act_wbname).Worksheets("评估结果汇总表").Unprotect("qwertyu123456789")
+                    Appexcel.Workbooks.Item(act_wbname).Sheets("评估结果汇总表").Range("a" & rowNum + 1).FormulaR1C1 = "=" & lastNo + 1
 
                     ' Column B links to A4 of the new sheet.
-                    Appexcel.Worksheets("评估结果汇总表").Range("b" & um + 1).FormulaR1C1 = "=" & sh_name & "!R4C1"
-                    Appexcel.Worksheets("评估结果汇总表").Range("c" & um + 1).FormulaR1C1 = Appexcel.ActiveSheet.Name
-                    Appexcel.Worksheets("评估结果汇总表").Range("e" & um + 1).value = "房产"
+                    Appexcel.Worksheets("评估结果汇总表").Range("b" & rowNum + 1).FormulaR1C1 = "=" & sh_name & "!R4C1"
+                    Appexcel.Worksheets("评估结果汇总表").Range("c" & rowNum + 1).FormulaR1C1 = Appexcel.ActiveSheet.Name
+                    Appexcel.Worksheets("评估结果汇总表").Range("e" & rowNum + 1).value = "房产"
                     Appexcel.Application.ScreenUpdating = True
                     '把值复制到空行 比如 表a 表a1 表a2 表a3 前面表a1，表a2为空 表a3，表a4不为空 把表a3，表a4写入到空行
-                    z = x1 - xuzhu - 1
-                    ' For example, A1 = 10 and B1 = 20 gives z = 9, so 3 rows are inserted.
-                    If z > 6 Then
-                        jisuan = z - 6
-                        erp = Appexcel.ActiveSheet.Cells(1, 2).value
+                    itemRows = totalRow - headerRow - 1
+                    ' For example, A1 = 10 and B1 = 20 gives itemRows = 9, so 3 rows are inserted.
+                    If itemRows > 6 Then
+                        addRows = itemRows - 6
+                        copyTotalRow = Appexcel.ActiveSheet.Cells(1, 2).value
                         '屏幕刷新 停止
                         Appexcel.ScreenUpdating = False
-                        For n = 1 To jisuan
-                            Appexcel.Workbooks.Item(ij).Sheets(sh_name).Unprotect("qwertyu123456789")
-                            Appexcel.Workbooks.Item(ij).Sheets(sh_name).Range("a" & erp - 1).Select()
+                        For n = 1 To addRows
+                            Appexcel.Workbooks.Item(act_wbname).Sheets(sh_name).Unprotect("qwertyu123456789")
+                            Appexcel.Workbooks.Item(act_wbname).Sheets(sh_name).Range("a" & copyTotalRow - 1).Select()
                             Appexcel.Selection.EntireRow.Insert()
-                            Appexcel.Workbooks.Item(ij).Sheets(sh_name).Protect("qwertyu123456789", DrawingObjects:=True, Contents:=True, _
+                            Appexcel.Workbooks.Item(act_wbname).Sheets(sh_name).Protect("qwertyu123456789", DrawingObjects:=True, Contents:=True, _
                             Scenarios:=True, AllowFormattingCells:=True)
                         Next
                         Appexcel.ScreenUpdating = True
-                        zichan = Appexcel.Workbooks.Item(ij).Sheets(sh_name).Range("b1").value
-                        Appexcel.Workbooks.Item(ij).Worksheets("评估结果汇总表").Range("d" & um + 1).FormulaR1C1 = "=" & sh_name & "!R" & zichan & "C2"
+                        resultNum = Appexcel.Workbooks.Item(act_wbname).Sheets(sh_name).Range("b1").value
+                        Appexcel.Workbooks.Item(act_wbname).Worksheets("评估结果汇总表").Range("d" & rowNum + 1).FormulaR1C1 = "=" & sh_name & "!R" & resultNum & "C2"
 
-                        For im = 17 To zichan - 1
+                        For im = 17 To resultNum - 1
                             Appexcel.ActiveSheet.Range("a" & im).value = Appexcel.Workbooks.Item(h_wbname).Sheets(sh_name).Range("a" & im).value
                             Appexcel.ActiveSheet.Range("b" & im).value = Appexcel.Workbooks.Item(h_wbname).Sheets(sh_name).Range("b" & im).value
                             Appexcel.ActiveSheet.Range("c" & im).value = Appexcel.Workbooks.Item(h_wbname).Sheets(sh_name).Range("c" & im).value
@@ -353,9 +353,9 @@ Public Class 导入与合并
                         Next
 
                     Else
-                        zichan = Appexcel.Workbooks.Item(ij).Sheets(sh_name).Range("b1").value
-                        Appexcel.Workbooks.Item(ij).Worksheets("评估结果汇总表").Range("d" & um + 1).FormulaR1C1 = "=" & sh_name & "!R" & zichan & "C2"
-                        For im = 17 To zichan - 1
+                        resultNum = Appexcel.Workbooks.Item(act_wbname).Sheets(sh_name).Range("b1").value
+                        Appexcel.Workbooks.Item(act_wbname).Worksheets("评估结果汇总表").Range("d" & rowNum + 1).FormulaR1C1 = "=" & sh_name & "!R" & resultNum & "C2"
+                        For im = 17 To resultNum - 1
                             Appexcel.ActiveSheet.Range("a" & im).value = Appexcel.Workbooks.Item(h_wbname).Sheets(sh_name).Range("a" & im).value
                             Appexcel.ActiveSheet.Range("b" & im).value = Appexcel.Workbooks.Item(h_wbname).Sheets(sh_name).Range("b" & im).value
                             Appexcel.ActiveSheet.Range("c" & im).value = Appexcel.Workbooks.Item(h_wbname).Sheets(sh_name).Range("c" & im).value
