@@ -185,7 +185,7 @@ Module Module1
     End Sub
 
     Public Sub Charows()
-        Dim TempStr As String, 当前行 As Integer, TempRows As Integer
+        Dim 插入行数 As String, 合计行 As Integer, TempRows As Integer
 
         On Error Resume Next
         If Appexcel.Worksheets("参数").Range("a1").value <> APP_NAME Then
@@ -200,16 +200,16 @@ Module Module1
         End If
 
 
-        当前行 = Appexcel.ActiveSheet.Cells(1, 2).value
+        合计行 = Appexcel.ActiveSheet.Cells(1, 2).value
         ' A cancelled or non-numeric entry gives 0, so the loop does not run.
-        TempStr = Val(InputBox("请输入拟插入行数，默认为1：", "增加行", "1"))
+        插入行数 = Val(InputBox("请输入拟插入行数，默认为1：", "增加行", "1"))
 
         ' The insert row is read once, so each pass inserts another blank row at the same place,
         ' e.g. B1 = 20 and 3 rows gives three new rows starting at row 19.
-        For TempRows = 1 To TempStr Step 1
+        For TempRows = 1 To 插入行数 Step 1
             Appexcel.Application.ScreenUpdating = False
             Appexcel.ActiveSheet.Unprotect(MyPassword)
-            Appexcel.ActiveSheet.Range("a" & 当前行 - 1).Select()
+            Appexcel.ActiveSheet.Range("a" & 合计行 - 1).Select()
             Appexcel.Selection.EntireRow.Insert()
             Appexcel.ActiveSheet.Protect(MyPassword, DrawingObjects:=True, Contents:=True, Scenarios:=True, AllowFormattingCells:=True)
 
@@ -217,9 +217,9 @@ Module Module1
         Next
 
     End Sub
-    Public Sub InsertRowDelete()
-        Dim 单元格地址 As Object, 第1行 As Object, 第2行 As Object
-        Dim TempStr As Object
+    Public Sub Shanrows()
+        Dim 单元格地址 As Object, 当前行 As Object, 合计行 As Object
+        Dim 单元格 As Object
         Dim MsgString
 
         On Error Resume Next
@@ -234,12 +234,12 @@ Module Module1
             Exit Sub
         End If
 
-        第1行 = Appexcel.ActiveCell.Row
-        第2行 = Appexcel.Cells(1, 2).value
+        当前行 = Appexcel.ActiveCell.Row
+        合计行 = Appexcel.Cells(1, 2).value
 
         ' The row named in B1 and the row after it may not be deleted, e.g. B1 = 20 protects rows
         ' 20 and 21. Only the active cell's row is compared here.
-        If ((第1行 = 第2行) Or (第1行 = (第2行 + 1))) Then
+        If ((当前行 = 合计行) Or (当前行 = (合计行 + 1))) Then
             MsgBox("对不起！当前光标所在的行系统不允许删除行。请重新选择删除点！", vbOKOnly + vbExclamation, "提示")
             Exit Sub
         End If
@@ -247,8 +247,8 @@ Module Module1
         单元格地址 = Appexcel.Selection.Address
         ' One confirmation covers the whole selection. The first cell holding a value asks once,
         ' and the loop then stops.
-        For Each TempStr In Appexcel.Range(单元格地址)
-            If TempStr.value <> 0 Then
+        For Each 单元格 In Appexcel.Range(单元格地址)
+            If 单元格.value <> 0 Then
                 If MsgBox(" 拟删除选中行的范围内存在数据，继续删除吗？" & Chr(10) & " 如何删除行中包含合计行，将直接破坏汇总表的数据。请谨慎！ ", vbOKCancel + vbQuestion, "提示") = vbCancel Then
                     Exit Sub
                 Else

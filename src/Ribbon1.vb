@@ -192,7 +192,7 @@ Public Class Ribbon1
     End Sub
     ''删除行
     Private Sub Button16_Click(ByVal sender As System.Object, ByVal e As RibbonControlEventArgs) Handles Button16.Click
-        InsertRowDelete()
+        Shanrows()
     End Sub
     ''撤销保护
     Private Sub Button15_Click(ByVal sender As System.Object, ByVal e As RibbonControlEventArgs) Handles Button15.Click
