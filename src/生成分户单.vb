@@ -142,14 +142,14 @@ Public Class 生成分户单
                         wdApp.Selection.TypeText("" & Appexcel.Sheets(address).Cells(4, 7).value)
                         wdApp.Selection.GoTo(What:=-1, Name:="被征收人")
                         wdApp.Selection.TypeText("" & Appexcel.Sheets(address).Cells(5, 3).value)
-                        Dim Kai As Integer
+                        Dim addRows As Integer
                         ' The template table has one data row (row 2); rows are added so that
                         ' every item fits. For example, with B1 = 12 there are items in rows 7 to
                         ' 11, and 4 rows are inserted, giving table rows 2 to 6.
-                        Kai = resultNum - 8
-                        If Kai > 0 Then
+                        addRows = resultNum - 8
+                        If addRows > 0 Then
                             wdApp.ActiveDocument.Tables(1).Cell(2, 1).Select()
-                            wdApp.Selection.InsertRowsBelow(Kai)
+                            wdApp.Selection.InsertRowsBelow(addRows)
                         End If
 
 
@@ -282,13 +282,13 @@ Public Class 生成分户单
                     wdApp.Documents.Add(System.AppDomain.CurrentDomain.SetupInformation.ApplicationBase & "\房产分户报告2019.dotx")
                     wdApp.Visible = True
                     wdApp.Activate()
-                    Dim Kai As Integer
+                    Dim addRows As Integer
                     ' Property item rows start at row 17. For example, with B1 = 20 there are
                     ' items in rows 17 to 19, and 2 rows are inserted, giving table rows 2 to 4.
-                    Kai = resultNum - 18
-                    If Kai > 0 Then
+                    addRows = resultNum - 18
+                    If addRows > 0 Then
                         wdApp.ActiveDocument.Tables(1).Cell(2, 1).Select()
-                        wdApp.Selection.InsertRowsBelow(Kai)
+                        wdApp.Selection.InsertRowsBelow(addRows)
                     End If
                     ' Sheet row j goes to table row j - 15, in columns 1 to 6.
                     For j = 17 To resultNum - 1
