@@ -74,7 +74,6 @@ Public Class 导入与合并
         '激活工作薄的名赋值
         act_wbname = Appexcel.ActiveWorkbook.Name
 
-
         Dim wbIndex As Integer
         ' With exactly two workbooks open, this is the one that is not active. With more, the last
         ' non-active one wins.
